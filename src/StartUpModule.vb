@@ -1279,7 +1279,8 @@ Module StartUpModule
 		Dim i As Integer
 		Dim KeyName As String
 
-		KeyName = vbNullString
+		' An empty list clears the section; Mono cannot pass a null string to a Declare.
+		KeyName = ""
 		i = WritePrivateProfileSection(SectionName, KeyName, strIniFileName)
 
 		' Same convention as WriteIniString: -1 on success, 0 on failure.

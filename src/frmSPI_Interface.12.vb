@@ -147,7 +147,7 @@ Partial Public Class frmSPI_Interface
                     Delay_MSec(50)
 
                     If bFactory = True Then
-                        lTimer = Timer
+                        lTimer = DateAndTime.Timer
                     End If
                     'bUpgrading = active, user hasn't aborted
                     While EOF(iUpgd_FileNum) = False And bUpgrading = True
@@ -192,7 +192,7 @@ Partial Public Class frmSPI_Interface
                                                     Else
                                                         txtUpgdMsg.Text = txtUpgdMsg.Text & " 00" & strHexNum
                                                     End If
-                                                    txtUpgdMsg.Text = txtUpgdMsg.Text & " : " & CInt(Timer - lTimer).ToString & " Secs"
+                                                    txtUpgdMsg.Text = txtUpgdMsg.Text & " : " & CInt(DateAndTime.Timer - lTimer).ToString & " Secs"
                                                 End If
 
                                                 iSendLine = -1
@@ -444,7 +444,7 @@ Partial Public Class frmSPI_Interface
         strTmp = lblMessages.Text
         If Timer2.Enabled Then
             lblMessages.Text = Format(Timer2.Interval / 1000, "0 Seconds Remaining")
-            dblTimer = Timer
+            dblTimer = DateAndTime.Timer
         Else
             lblMessages.Text = "Press Accept when done"
         End If
@@ -480,16 +480,16 @@ Partial Public Class frmSPI_Interface
                             lCenter = Math.Abs((iMaxVal - iMinVal) \ 2)
                         End If
 
-                        nudFS.Value = sSetForUnits(iNdx, 0, iMaxVal)
-                        nudC.Value = sSetForUnits(iNdx, 1, lA2D)
-                        nudDB.Value = sSetForUnits(iNdx, 2, iMinVal)
+                        nudFS.Value = sSetForUnits(iNdx, 0, iMaxVal).Value
+                        nudC.Value = sSetForUnits(iNdx, 1, lA2D).Value
+                        nudDB.Value = sSetForUnits(iNdx, 2, iMinVal).Value
                     End If
                 End If
             Else
                 Exit Do
             End If
             If Timer2.Enabled Then
-                lblMessages.Text = Format((Timer2.Interval / 1000) - (Timer - dblTimer), "0 Seconds Remaining")
+                lblMessages.Text = Format((Timer2.Interval / 1000) - (DateAndTime.Timer - dblTimer), "0 Seconds Remaining")
             End If
         Loop
 
@@ -506,7 +506,7 @@ Partial Public Class frmSPI_Interface
             Do Until False
                 'done yet?
                 If Timer2.Enabled Then
-                    lblMessages.Text = Format((Timer2.Interval / 1000) - (Timer - dblTimer), "0 Seconds Remaining")
+                    lblMessages.Text = Format((Timer2.Interval / 1000) - (DateAndTime.Timer - dblTimer), "0 Seconds Remaining")
                 End If
                 Application.DoEvents()
                 iRtns = iGetSettings(False, iCmnd)
@@ -557,10 +557,10 @@ Partial Public Class frmSPI_Interface
                     ulChanged = ulChanged Or &H700UL
 
                     ' The dead band is the spread of the readings taken at center.
-                    nudDB.Value = sSetForUnits(iNdx, 2, iCtrMax - iCtrMin)
+                    nudDB.Value = sSetForUnits(iNdx, 2, iCtrMax - iCtrMin).Value
                     lDBd(iNdx) = iCtrMax - iCtrMin
 
-                    nudC.Value = sSetForUnits(iNdx, 1, lCenter)
+                    nudC.Value = sSetForUnits(iNdx, 1, lCenter).Value
                     lCtr(iNdx) = lCenter
 
                     ' If center plus range is above &H400, only 1 count is taken off.
@@ -568,7 +568,7 @@ Partial Public Class frmSPI_Interface
                         iMaxVal = iMaxVal - 1
                     End If
 
-                    nudFS.Value = sSetForUnits(iNdx, 0, iMaxVal + lCenter)
+                    nudFS.Value = sSetForUnits(iNdx, 0, iMaxVal + lCenter).Value
                     lFS(iNdx) = iMaxVal + lCenter
 
                 End If

@@ -62,7 +62,7 @@ Partial Public Class frmSPI_Interface
     ''' Both bounds are fixed when the array is sized. ReDim Preserve can change only the last
     ''' dimension, so adding rows requires a fresh ReDim, which loses the existing contents.
     ''' </summary>
-    Private iUnits(,) As Integer
+    Private iUnits(2, 2) As Integer
     Private iWin As Integer
     ''' <summary>
     ''' ULong ranges from 0 to 2^64 - 1. With the default integer overflow checks, any arithmetic

@@ -1,0 +1,156 @@
+Imports System.Collections.ObjectModel
+Imports System.Reflection
+
+''' <summary>
+''' Runs the program in this process as a user does: a fresh start with a command line and a
+''' settings folder, then its own controls clicked, typed into and read.
+''' </summary>
+Module App
+    Friend ReadOnly Program As [Assembly] = GetType(SPI_Interface.frmSPI_Interface).Assembly
+    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+    Friend AppData As String
+
+    ''' <summary>The program's main window (its default instance).</summary>
+    Friend ReadOnly Property Main As SPI_Interface.frmSPI_Interface
+        Get
+            Return DirectCast(My_("Forms").GetType().GetProperty("frmSPI_Interface", Any).GetValue(My_("Forms")), SPI_Interface.frmSPI_Interface)
+        End Get
+    End Property
+
+    Private Function My_(name As String) As Object
+        Return Program.GetType("SPI_Interface.My.MyProject").GetProperty(name, Any).GetValue(Nothing)
+    End Function
+
+    Private Function Field(name As String) As FieldInfo
+        For Each t In Program.GetTypes()
+            Dim f = t.GetField(name, Any Xor BindingFlags.Instance)
+            If f IsNot Nothing AndAlso t.Name <> "frmSPI_Interface" Then Return f
+        Next
+        Throw New MissingFieldException(name)
+    End Function
+
+    ''' <summary>A module variable of the program.</summary>
+    Friend Function Var(name As String) As Object
+        Return Field(name).GetValue(Nothing)
+    End Function
+
+    Friend Sub SetVar(name As String, value As Object)
+        Field(name).SetValue(Nothing, value)
+    End Sub
+
+    ''' <summary>Calls a module routine of the program.</summary>
+    Friend Function Run(name As String, ParamArray args() As Object) As Object
+        For Each t In Program.GetTypes()
+            Dim m = t.GetMethod(name, Any Xor BindingFlags.Instance)
+            If m IsNot Nothing Then Return m.Invoke(Nothing, args)
+        Next
+        Throw New MissingMethodException(name)
+    End Function
+
+    ''' <summary>Calls a routine of the main window.</summary>
+    Friend Function RunForm(name As String, ParamArray args() As Object) As Object
+        Return GetType(SPI_Interface.frmSPI_Interface).GetMethod(name, Any).Invoke(Main, args)
+    End Function
+
+    ''' <summary>A control or component of a form, by its name in the designer.</summary>
+    Friend Function Ctl(Of T)(name As String, Optional form As Form = Nothing) As T
+        Dim f As Form = If(form, Main)
+        Return DirectCast(f.GetType().GetProperty(name, Any).GetValue(f), T)
+    End Function
+
+    ''' <summary>
+    ''' Starts the program anew: module state as a new process has it, the settings folder
+    ''' (kept across starts unless fresh), the command line, and the main window shown.
+    ''' </summary>
+    Friend Sub Start(fresh As Boolean, ParamArray args() As String)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
+            f.Dispose()
+        Next
+        For Each t In Program.GetTypes()
+            If t.IsGenericTypeDefinition OrElse t.Namespace <> "SPI_Interface" Then Continue For
+            For Each f In t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+                If Not f.IsLiteral AndAlso Not f.IsInitOnly Then f.SetValue(Nothing, Nothing)
+            Next
+            If t.TypeInitializer IsNot Nothing Then t.TypeInitializer.Invoke(Nothing, Nothing)
+        Next
+        If fresh OrElse AppData Is Nothing Then
+            AppData = Path.Combine(Path.GetTempPath(), "spi-test-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(AppData)
+        End If
+        Environment.SetEnvironmentVariable("APPDATA", AppData)
+        My_("Application").GetType().GetProperty("InternalCommandLine", Any).SetValue(My_("Application"), New ReadOnlyCollection(Of String)(args))
+        Main.Show()
+        Pump()
+    End Sub
+
+    ''' <summary>The program's settings folder.</summary>
+    Friend ReadOnly Property Settings As String
+        Get
+            Return Path.Combine(AppData, "Acme Motion", "SPI Interface")
+        End Get
+    End Property
+
+    ''' <summary>Lets the window handle what is queued, for ms milliseconds at least.</summary>
+    Friend Sub Pump(Optional ms As Integer = 50)
+        Dim until = DateTime.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop While DateTime.Now < until
+    End Sub
+
+    ''' <summary>Clicks a button, menu item or label of a form.</summary>
+    Friend Sub Click(name As String, Optional form As Form = Nothing)
+        Dim c = Ctl(Of Object)(name, form)
+        If TypeOf c Is Button Then
+            DirectCast(c, Button).PerformClick()
+        ElseIf TypeOf c Is ToolStripItem Then
+            DirectCast(c, ToolStripItem).PerformClick()
+        Else
+            c.GetType().GetMethod("OnClick", Any).Invoke(c, {EventArgs.Empty})
+        End If
+        Pump()
+    End Sub
+
+    ''' <summary>Picks the first port in the list, as the user does before Connect.</summary>
+    Friend Sub PickPort(Optional port As String = Nothing)
+        Dim cbo = Ctl(Of ComboBox)("cboUSB")
+        If port Is Nothing Then cbo.SelectedIndex = 0 Else cbo.SelectedItem = port
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next window that opens over the main one (a message box or a dialog of the
+    ''' program) with act, while the program waits on it; the window's title is kept in Seen.
+    ''' </summary>
+    Friend Sub WhenDialog(act As Action(Of Form))
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If f IsNot Main AndAlso f.Visible AndAlso Not f.IsDisposed Then
+                        tmr.Stop()
+                        tmr.Dispose()
+                        Seen.Add(f.Text)
+                        act(f)
+                        Exit For
+                    End If
+                Next
+            End Sub
+        tmr.Start()
+    End Sub
+
+    Friend ReadOnly Seen As New List(Of String)
+
+    ''' <summary>Clicks the button of a window whose caption is text.</summary>
+    Friend Sub Press(f As Form, text As String)
+        For Each b In AllControls(f).OfType(Of Button)()
+            If b.Text.Replace("&", "") = text Then b.PerformClick() : Return
+        Next
+        Throw New InvalidOperationException("no button " & text & " on " & f.Text)
+    End Sub
+
+    Friend Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+End Module

@@ -1,0 +1,75 @@
+''' <summary>Start, exit, the About box, the offline drive types and the settings file.</summary>
+<Collection("Program")>
+Public Class StartTests
+
+    <Fact>
+    Public Sub ExitKeepsTheWindowPositionForTheNextStart()
+        Start(True)
+        Assert.Equal(FormStartPosition.CenterScreen, Main.StartPosition)
+        Assert.True(Ctl(Of Button)("btnConnect").Visible)
+        Assert.Contains("/dev/ttyS0", Ctl(Of ComboBox)("cboUSB").Items.Cast(Of String)())
+        Main.Location = New Drawing.Point(123, 77)
+        Pump()
+        Dim left = Main.Left, top = Main.Top
+        Click("btnExit")
+        Dim ini = File.ReadAllText(Path.Combine(Settings, "SPI_Interface.INI"))
+        Assert.Contains("Left=" & left, ini)
+        Assert.Contains("Top=" & top, ini)
+
+        Start(False)
+        Assert.Equal(FormStartPosition.Manual, Main.StartPosition)
+        Assert.Equal(left, Main.Left)
+        Assert.Equal(top, Main.Top)
+        Click("mnuExit")
+        Assert.True(Main.IsDisposed OrElse Not Main.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub AMalformedOrMissingSettingStartsWithItsDefault()
+        Start(True)
+        Click("btnExit")
+        File.WriteAllText(Path.Combine(Settings, "SPI_Interface.INI"), "[Setup]" & vbCrLf & "Left" & vbCrLf & "MD_DFLTMSG=yes" & vbCrLf)
+        Start(False)
+        Assert.Equal(FormStartPosition.CenterScreen, Main.StartPosition)
+        Assert.False(CBool(Var("bShowMD_DfltMsg")))
+        Assert.Equal(-1L, Var("lSPI_Top"))
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheProgramAndCloses()
+        Start(True)
+        Dim name = "", version = "", picture As Drawing.Image = Nothing
+        WhenDialog(Sub(f)
+                       name = Ctl(Of Label)("lblName", f).Text
+                       version = Ctl(Of Label)("lblVersion", f).Text
+                       picture = Ctl(Of PictureBox)("PictureBox9", f).Image
+                       Click("cmdClose", f)
+                   End Sub)
+        Click("mnuAbout")
+        Assert.Equal("SPI Interface", name)
+        Assert.Contains(GetType(SPI_Interface.frmSPI_Interface).Assembly.GetName().Version.ToString(), version)
+        Assert.Equal(New Drawing.Size(128, 128), picture.Size)
+    End Sub
+
+    <Fact>
+    Public Sub OfflineSpeedControlShowsItsDefaults()
+        Start(True, "-U", "-v3.0.05")
+        PickPort()
+        Click("btnConnect")
+        Assert.True(Ctl(Of GroupBox)("gbxSpeedControlInterface").Visible)
+        Assert.False(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
+        Assert.Contains("v3.0.05", Ctl(Of GroupBox)("gbxSpeedControlInterface").Text)
+        Assert.Equal(25D, Ctl(Of NumericUpDown)("nudS_MRC").Value)
+        Assert.Equal(5D, Ctl(Of NumericUpDown)("nudS_MHC").Value)
+    End Sub
+
+    <Fact>
+    Public Sub OfflineMotorInterfaceShowsTheMotorView()
+        Start(True, "-M", "-v3.0.05")
+        PickPort()
+        Click("btnConnect")
+        Assert.True(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
+        Assert.False(Ctl(Of GroupBox)("gbxSpeedControlInterface").Visible)
+        Assert.Contains("Motor Interface (v3.0.05", Ctl(Of GroupBox)("gbxMotorInterface").Text)
+    End Sub
+End Class
