@@ -220,7 +220,8 @@ Partial Public Class frmSPI_Interface
 
         lblMessage.Text = ""
 
-        ' Starts at 2 so a port name not starting with "C" ends in Comm_Fault(2).
+        ' Starts at 2 so a port name that is neither a COM name nor a /dev/ path ends in
+        ' Comm_Fault(2).
         Dim Result As Integer = 2
 
         ' A forced drive type skips the port entirely: defaults are loaded and the result counts
@@ -234,7 +235,7 @@ Partial Public Class frmSPI_Interface
 
         Else
 
-            If Mid(PortSetting.Name, 1, 1) = "C" Then
+            If Mid(PortSetting.Name, 1, 1) = "C" Or Mid(PortSetting.Name, 1, 5) = "/dev/" Then
 
                 Comm.PortName = PortSetting.Name
 
@@ -279,6 +280,7 @@ Partial Public Class frmSPI_Interface
 
         Else
 
+            bConnected = True
             If SPI_Input(1) = Asc("F") Then bShow_PWMs = True
 
             ' Before version 3, part number and upgrade menus stay disabled and the motor and

@@ -482,7 +482,29 @@ Partial Public Class frmSPI_Interface
                 SPI_Input(3) = 0
         End Select
     End Sub
+    ''' <summary>
+    ''' Reads the motor settings of a motor interface below version 3 from SPI_Input, starting at
+    ''' byte 4 + iOffset, and shows them when bChgVals is set. The caller reads the fault.
+    ''' </summary>
     Private Sub Display_Drv_Settings(ByVal iOffset As Integer, ByVal bChgVals As Boolean)
+        On Error Resume Next
+        iMRC = SPI_Input(4 + iOffset)
+        iMHC = SPI_Input(5 + iOffset)
+        iMSEL = SPI_Input(6 + iOffset)
+        If iMSEL = 0 Then iMSEL = 256
+        iDIR = SPI_Input(7 + iOffset)
+        lHCDT = SPI_Input(8 + iOffset) * 256 + SPI_Input(9 + iOffset)
+        iCLKTYP = SPI_Input(10 + iOffset)
+        iCLKIOF = SPI_Input(11 + iOffset)
+        If bChgVals Then
+            nudM_MRC.Value = iMRC
+            nudM_MHC.Value = iMHC
+            cboM_MSEL.Text = iMSEL.ToString
+            If iDIR = 0 Then rbtnM_CW.Checked = True Else rbtnM_CCW.Checked = True
+            nudM_HCDT.Value = lHCDT
+            cboM_ClockType.SelectedIndex = iCLKTYP
+            cboM_ClockIOF.SelectedIndex = iCLKIOF
+        End If
     End Sub
 
     ''' <summary>

@@ -485,6 +485,7 @@ Partial Public Class frmSPI_Interface
             ' The port is closed so another one can be chosen. The view menus stay disabled until
             ' reconnecting.
             If (Comm.IsOpen) Then Comm.Close()
+            bConnected = False
             btnConnect.Enabled = True
             UncheckMenus()
 

@@ -1763,6 +1763,11 @@ Partial Class frmSPI_Interface
         Me.Label46.TabIndex = 3
         Me.Label46.Text = "USB Port:"
         '
+        'Comm
+        '
+        ' A read of an empty port waits no longer than this (Mono otherwise waits for ever).
+        Me.Comm.ReadTimeout = 500
+        '
         'cboUSB
         '
         Me.cboUSB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList

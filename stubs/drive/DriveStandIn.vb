@@ -1,0 +1,192 @@
+''' <summary>
+''' Stand-in for the motor-drive interface board (a device that can't be had here). It reads the
+''' program's request frames (DLE 01 L W0..W(L-1) DLE EOT) on stdin and writes one reply frame per
+''' request on stdout, in one write, answering from settings it keeps in memory. Run it behind
+''' socat on a pseudo-terminal (start-drive.sh). Command line:
+'''   DriveStandIn LETTER VERSION [sweep=N]
+''' LETTER is the identity (U u S s speed control, M F H L l h motor interface), VERSION as
+''' 3.0.05 (sent as the bytes 30 05); sweep=N: the A2D input sweeps its range for the first N
+''' readings, then rests at its center with a little spread.
+''' </summary>
+Module DriveStandIn
+    Private Identity As Byte
+    Private VerHi, VerLo As Byte
+    Private Speed As Boolean
+    Private Rev As Integer   ' version x 1000, 3.0.05 -> 3005
+    ' Reply images by read command; index k is the reply's data byte Rk.
+    Private ReadOnly Pages As New Dictionary(Of Integer, Byte())
+    Private A2DReads, SweepReads As Integer
+    Private VelReads As Integer
+
+    Sub Main(args() As String)
+        Identity = AscW(args(0)(0))
+        Dim v = args(1).Split("."c)
+        VerHi = CByte(CInt(v(0)) * 16 + CInt(v(1)))
+        VerLo = Convert.ToByte(v(2), 16)
+        Rev = CInt(v(0)) * 1000 + CInt(v(1)) * 100 + CInt(v(2))
+        Speed = "UuSs".Contains(ChrW(Identity))
+        SweepReads = 60
+        For Each a In args
+            If a.StartsWith("sweep=") Then SweepReads = CInt(a.Substring(6))
+        Next
+        FillPages()
+
+        Dim input = Console.OpenStandardInput(), output = Console.OpenStandardOutput()
+        Console.Error.WriteLine("drive ready")
+        Do
+            Dim request = ReadFrame(input)
+            If request Is Nothing Then Exit Do
+            Dim reply = Answer(request)
+            output.Write(reply, 0, reply.Length)
+            output.Flush()
+        Loop
+    End Sub
+
+    ''' <summary>The payload W0..W(L-1) of the next frame, or Nothing at the end of the input.</summary>
+    Private Function ReadFrame(input As IO.Stream) As Byte()
+        Dim prev = -1, b As Integer
+        Do
+            b = input.ReadByte()
+            If b < 0 Then Return Nothing
+            If prev = &H10 And b = 1 Then Exit Do
+            prev = b
+        Loop
+        Dim length = input.ReadByte()
+        If length < 0 Then Return Nothing
+        Dim payload(length - 1) As Byte
+        For i = 0 To length - 1
+            b = input.ReadByte()
+            If b < 0 Then Return Nothing
+            payload(i) = CByte(b)
+        Next
+        input.ReadByte() : input.ReadByte()   ' DLE EOT
+        Return payload
+    End Function
+
+    ''' <summary>The reply frame: DLE 01 L M0 R1..R(L-1) DLE EOT, with R1 the identity.</summary>
+    Private Function Answer(w() As Byte) As Byte()
+        Dim r(w.Length - 1) As Byte
+        Dim cmd = w(0)
+        r(0) = Identity
+        If r.Length > 3 Then r(2) = VerHi : r(3) = VerLo
+        Select Case cmd
+            Case &H40, &H41, &H61, &H62, &H67
+                Dim page = Pages(If(cmd = &H41, &H61, CInt(cmd)))
+                Array.Copy(page, 4, r, 4, Math.Max(0, Math.Min(page.Length, r.Length) - 4))
+            Case &H48
+                Dim value = A2D()
+                If r.Length > 3 Then r(2) = CByte(value \ 256) : r(3) = CByte(value And &HFF)
+            Case &H63
+                VelReads += 1
+                Dim counts = CLng((1000 + 37 * (VelReads Mod 20)) * 1.67772)
+                For i = 0 To 2
+                    If 4 + i < r.Length Then r(4 + i) = CByte((counts >> (8 * (2 - i))) And &HFF)
+                Next
+            Case &H80, &H81, &HA1, &HA2, &HA7
+                Store(w)
+        End Select
+        r(1) = Identity
+        Dim frame As New List(Of Byte) From {&H10, 1, CByte(w.Length)}
+        frame.AddRange(r)
+        frame.AddRange({CByte(&H10), CByte(4)})
+        Return frame.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Where a write lands in its read page: the page, the offset from payload byte p to reply byte
+    ''' R(p + offset), the payload byte of the checksum, and the reply byte of the fault.
+    ''' </summary>
+    Private Sub Layout(cmd As Byte, ByRef page As Integer, ByRef offset As Integer, ByRef check As Integer, ByRef fault As Integer)
+        offset = 3
+        Select Case cmd
+            Case &H80
+                page = &H40
+                If Speed Then
+                    check = If(Rev < 3000, 20, If("Ss".Contains(ChrW(Identity)), 37, If(Rev <= 3003, 44, 51)))
+                ElseIf Rev < 3000 Then
+                    offset = 6 : check = 5 : fault = 15 : Return
+                Else
+                    check = If(Rev <= 3001, 13, 14)
+                End If
+            Case &H81, &HA1
+                page = &H61
+                check = If(If(Speed, Rev = 3000, Rev <= 3002), 8, 5)
+            Case &HA7
+                page = &H67 : check = 4
+            Case &HA2
+                page = &H62 : check = 49
+                If Not Speed And Rev >= 3002 Then offset = 6
+        End Select
+        fault = check + offset
+    End Sub
+
+    ''' <summary>Stores a write whose checksum is good; a bad one sets the SPI checksum fault bit.</summary>
+    Private Sub Store(w() As Byte)
+        Dim page, offset, check, fault As Integer
+        Layout(w(0), page, offset, check, fault)
+        Dim image = Pages(page)
+        Dim sum = 0
+        For p = 0 To Math.Min(check, w.Length - 1)
+            sum += w(p)
+        Next
+        If check >= w.Length OrElse (sum And &HFF) <> 0 Then
+            image(fault) = CByte(image(fault) Or 4)
+            Return
+        End If
+        For p = 1 To check - 1
+            image(p + offset) = w(p)
+        Next
+        If page = &H61 Then image(5) = CByte(image(5) And &H7F)   ' bit 7 of PER: do not save
+        image(fault) = CByte(image(fault) And Not 4)
+    End Sub
+
+    ''' <summary>The A2D input: a sweep over its range, then its center with a little spread.</summary>
+    Private Function A2D() As Integer
+        A2DReads += 1
+        If A2DReads <= SweepReads Then
+            Dim phase = A2DReads Mod 40
+            Return 100 + If(phase < 20, phase, 40 - phase) * 40
+        End If
+        Return 512 + (A2DReads Mod 5) - 2
+    End Function
+
+    Private Sub Put(page As Integer, at As Integer, ParamArray values() As Integer)
+        For i = 0 To values.Length - 1
+            Pages(page)(at + i) = CByte(values(i))
+        Next
+    End Sub
+
+    Private Sub PutText(page As Integer, at As Integer, text As String, size As Integer)
+        For i = 0 To size - 1
+            Pages(page)(at + i) = If(i < text.Length, CByte(AscW(text(i))), CByte(&HFF))
+        Next
+    End Sub
+
+    ''' <summary>The board's settings when it starts.</summary>
+    Private Sub FillPages()
+        For Each p In {&H40, &H61, &H62, &H67}
+            Pages(p) = New Byte(71) {}
+        Next
+        PutText(&H40, 4, "DRV", 3)
+        If Speed Then
+            ' FS, CTR (lo, hi), DB, input mode, ACCL, DECL (LE32), VI, VM (LE24), MRC, MHC, HCDT,
+            ' MSEL, MSDT, clock byte, step width, debounce, warning temperature, filter (LE16).
+            Put(&H40, 7, &HE8, 3, 0, 2, 4, 0, &H20, &HA1, 7, 0, &H80, &H1A, 6, 0, &HB0, 4, 0, &H30, &H75, 0,
+                40, 10, &H58, 2, 16, &H14, 0, 1, 12, 5, 75, 2, 0)
+            ' A2 and PWM sources: FS, CTR, DB, filter.
+            Put(&H40, 40, &HBC, 2, 0, 2, 6, 3, 0, &HFF, 3, 0, 0, 1, 1, 0)
+            PutText(&H62, 4, "PN-1234", 32)
+            PutText(&H62, 36, "SN0001", 16)
+        Else
+            ' MRC, MHC, MSEL, DIR, HCDT (hi, lo), clock type, clock filter, warning temperature, EN.
+            Put(&H40, 7, 30, 8, 64, 1, 2, &HBC, 1, 3)
+            If Rev >= 3000 Then Put(&H40, 15, 70, 1)
+            Dim at = If(Rev >= 3002, 7, 4)
+            PutText(&H62, 4, "DRV", 3)
+            PutText(&H62, at, "MDM-5678", 32)
+            PutText(&H62, at + 32, "SN0002", 16)
+        End If
+        Put(&H61, 4, &H57, 80, &H9B, &H26)
+        Put(&H67, 4, &H41, &HFE, &HFD)
+    End Sub
+End Module
