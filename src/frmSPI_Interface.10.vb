@@ -472,22 +472,14 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub chkInvDir_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkInvDir.CheckedChanged
-        ' CInt(True) is -1, so the negation gives 1 for checked. The bit counts as changed only
-        ' while the box differs from the stored iInvDir, and toggling back clears it.
-        If -CInt(chkInvDir.Checked) <> iInvDir Then
-            Set_Changed(4294967296UL, True)
-        Else
-            Set_Changed(4294967296UL, False)
-        End If
+        ' Set_Changed counts the bit as changed only while the box differs from the stored
+        ' iInvDir, and toggling back clears it.
+        Set_Changed(4294967296UL, True)
     End Sub
 
     Private Sub chkInvStep_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkInvStep.CheckedChanged
         ' As with direction, the bit is marked only while the box differs from the stored setting.
-        If chkInvStep.Checked <> (iInvStp = 1) Then
-            Set_Changed(8589934592UL, True)
-        Else
-            Set_Changed(8589934592UL, False)
-        End If
+        Set_Changed(8589934592UL, True)
     End Sub
 
     Private Sub cboM_MSEL_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboM_MSEL.SelectedIndexChanged
@@ -513,6 +505,11 @@ Partial Public Class frmSPI_Interface
     Private Sub nudM_MHC_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudM_MHC.ValueChanged
         If bProcessing Then Exit Sub
         Set_Changed(2UL, True)
+    End Sub
+
+    Private Sub nudM_WTemp_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudM_WTemp.ValueChanged
+        If bProcessing Then Exit Sub
+        Set_Changed(256UL, True)
     End Sub
 
     Private Sub rbtnM_CW_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnM_CW.CheckedChanged
@@ -750,6 +747,7 @@ Partial Public Class frmSPI_Interface
             iOut_CLKTYP = cboS_OC_TYP.SelectedIndex + (iInvDir * 128) + (iInvStp * 64)
             iStepW = CInt(nudS_OC_StepW.Value)
             iDebounce = CInt(nudSwDebounce.Value)
+            iWarnTemp = CInt(nudS_WTemp.Value)
         Else
             iMRC = CInt(nudM_MRC.Value)
             iMHC = CInt(nudM_MHC.Value)
@@ -775,7 +773,6 @@ Partial Public Class frmSPI_Interface
         iPWMPER = CInt(nudPER.Value)
         iPWMSFRQ = CInt(Val(txtSFRQ.Text))
         iPWMCTL = CInt(Val(txtCTL.Text))
-        iWarnTemp = CInt(nudS_WTemp.Value)
         strPartNumber = txtPartNumber.Text
         strSerialNumber = txtSerialNumber.Text
         iOptions(0) = CInt(nudOption_0.Value)

@@ -320,6 +320,10 @@ Partial Public Class frmSPI_Interface
             End If
             Call UncheckMenus()
 
+            ' The main view opens, so a Set sends the main layout, as mnuMain_Click does.
+            bPWM_Settings = False
+            bOPTNS_Settings = False
+            bPNSN_Settings = False
             mnuMain.Checked = True
 
             Call HidePanels()

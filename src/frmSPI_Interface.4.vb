@@ -674,9 +674,9 @@ Partial Public Class frmSPI_Interface
                             If (iMDType = 2) And (sVer < 3) Then
                                 Select Case b
                                     Case 1
-                                        Byte_Val = nudS_MRC.Value
+                                        Byte_Val = nudM_MRC.Value
                                     Case 2
-                                        Byte_Val = nudS_MHC.Value
+                                        Byte_Val = nudM_MHC.Value
                                     Case 3
                                         Byte_Val = Val(cboM_MSEL.Text)
                                         If Byte_Val = 256 Then

@@ -235,7 +235,7 @@ Partial Public Class frmSPI_Interface
                 iTemp = iUnits(1, i)
                 If iUnits(1, i) > 1 Then iTemp = Math.Pow(2, A2_Index)
                 bFlag = bConvert_Units(i, iUnits(1, i), iTemp)
-                Set_Changed(iTemp, bFlag)
+                Set_Changed(Math.Pow(2, 8 + i), bFlag)
             Next
 
             Set_Changed(4096, True)

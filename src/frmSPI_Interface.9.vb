@@ -519,13 +519,13 @@ Partial Public Class frmSPI_Interface
                                 End If
                                 ulFault = ulFault And &HFFFFFFFB
                             Case &H20
-                                If CInt(rbtnM_CW.Checked) <> iEnable Then '            Set Main Counter Direction 65
+                                If -CInt(rbtnM_CCW.Checked) <> iDIR Then '            Set Main Counter Direction 65
                                     ulChanged = ulChanged Or &H20
                                 Else : ulChanged = ulChanged And &HFFFFFFDF
                                 End If
                                 ulFault = ulFault And &HFFFFFFDF
                             Case &H200
-                                If CInt(rbtnM_EN_High.Checked) <> iEnable Then '     Set Stop I/O = High Enable Drive 69
+                                If -CInt(rbtnM_EN_High.Checked) <> iEnable Then '     Set Stop I/O = High Enable Drive 69
                                     ulChanged = ulChanged Or &H200
                                 Else : ulChanged = ulChanged And &HFFFFFDFF
                                 End If

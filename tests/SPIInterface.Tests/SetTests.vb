@@ -1,0 +1,137 @@
+''' <summary>Editing settings and sending them to the drive stand-in with Set.</summary>
+<Collection("Program")>
+Public Class SetTests
+
+    Private Shared Sub Connect(drive As Drive, ParamArray args() As String)
+        Start(True, args)
+        PickPort(drive.Port)
+        Click("btnConnect")
+    End Sub
+
+    Private Shared Function Text(name As String) As String
+        Return Ctl(Of Control)(name).Text
+    End Function
+
+    Private Shared Function Number(name As String) As Decimal
+        Return Ctl(Of NumericUpDown)(name).Value
+    End Function
+
+    <Fact>
+    Public Sub SpeedControlSetSendsTheEditedSettings()
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive)
+            Ctl(Of TextBox)("txtVM").Text = "45000"
+            Ctl(Of NumericUpDown)("nudS_MRC").Value = 55
+            Ctl(Of RadioButton)("rbtnA1_0_10").Checked = True
+            Ctl(Of CheckBox)("chkInvDir").Checked = True
+            Pump()
+            Assert.Equal(Drawing.Color.Blue, Ctl(Of TextBox)("txtVM").ForeColor)
+            Assert.Equal(Drawing.Color.Blue, Ctl(Of NumericUpDown)("nudS_MRC").ForeColor)
+            Assert.True(Ctl(Of Button)("btnSet").Enabled)
+            Click("btnSet")
+            Assert.Equal(Drawing.Color.Black, Ctl(Of TextBox)("txtVM").ForeColor)
+            Assert.Equal("45000", Text("txtVM"))
+            Assert.Equal(55D, Number("nudS_MRC"))
+            Assert.True(Ctl(Of RadioButton)("rbtnA1_0_10").Checked)
+            Assert.Equal("None", Text("cboFault"))
+
+            Start(True)
+            PickPort(drive.Port)
+            Click("btnConnect")
+            Assert.Equal("45000", Text("txtVM"))
+            Assert.Equal(55D, Number("nudS_MRC"))
+            Assert.Equal("500000", Text("txtA"))
+            Assert.Equal(1000D, Number("nudFS"))
+            Assert.True(Ctl(Of RadioButton)("rbtnA1_0_10").Checked)
+            Assert.True(Ctl(Of CheckBox)("chkInvDir").Checked)
+            ' A drive whose invert bits are set can be edited and set again.
+            Ctl(Of NumericUpDown)("nudS_MHC").Value = 20
+            Pump()
+            Assert.True(Ctl(Of Button)("btnSet").Enabled)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("3.0.05")>
+    <InlineData("2.0.06")>
+    Public Sub MotorInterfaceSetSendsTheEditedSettings(version As String)
+        Using drive As New Drive("M", version)
+            Connect(drive)
+            Ctl(Of NumericUpDown)("nudM_MRC").Value = 45
+            Ctl(Of NumericUpDown)("nudM_MHC").Value = 12
+            Ctl(Of RadioButton)("rbtnM_CW").Checked = True
+            Pump()
+            Assert.Equal(Drawing.Color.Blue, Ctl(Of NumericUpDown)("nudM_MRC").ForeColor)
+            Click("btnSet")
+            Assert.Equal(45D, Number("nudM_MRC"))
+
+            Start(True)
+            PickPort(drive.Port)
+            Click("btnConnect")
+            Assert.Equal(45D, Number("nudM_MRC"))
+            Assert.Equal(12D, Number("nudM_MHC"))
+            Assert.True(Ctl(Of RadioButton)("rbtnM_CW").Checked)
+            Assert.Equal(700D, Number("nudM_HCDT"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALoneWarningTemperatureEditIsSent()
+        Using drive As New Drive("M", "3.0.05")
+            Connect(drive)
+            Ctl(Of NumericUpDown)("nudM_WTemp").Value = 60
+            Pump()
+            Assert.Equal(Drawing.Color.Blue, Ctl(Of NumericUpDown)("nudM_WTemp").ForeColor)
+            Click("btnSet")
+            Start(True)
+            PickPort(drive.Port)
+            Click("btnConnect")
+            Assert.Equal(60D, Number("nudM_WTemp"))
+            Assert.Equal(Drawing.Color.Black, Ctl(Of NumericUpDown)("nudM_MRC").ForeColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MotorSettingsOptionsAndSerialNumberAreSet()
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive, "-p", "-P")
+            Click("mnuMotor")
+            Ctl(Of Control)("txtMSK").Text = "52"
+            Ctl(Of NumericUpDown)("nudPER").Value = 70
+            Pump()
+            Click("btnSet")
+            Ctl(Of NumericUpDown)("nudPER").Value = 20
+            Click("mnuRecall")
+            Assert.Equal("52", Text("txtMSK"))
+            Assert.Equal(70D, Number("nudPER"))
+
+            Click("mnuOptions")
+            Ctl(Of NumericUpDown)("nudOption_1").Value = &H33
+            Pump()
+            Click("btnSet")
+            Ctl(Of NumericUpDown)("nudOption_1").Value = 1
+            Click("mnuRecall")
+            Assert.Equal(51D, Number("nudOption_1"))
+            Assert.Equal(65D, Number("nudOption_0"))
+
+            Click("mnuPN_SN")
+            Ctl(Of TextBox)("txtSerialNumber").Text = "SN7777"
+            Pump()
+            Click("btnSet")
+            Ctl(Of TextBox)("txtSerialNumber").Text = "x"
+            Click("mnuRecall")
+            Assert.Equal("SN7777", Text("txtSerialNumber"))
+            Assert.Equal("PN-1234", Text("txtPartNumber"))
+
+            ' Connected again, the main view's Set sends the main layout.
+            Click("mnuComm")
+            Click("btnConnect")
+            Ctl(Of TextBox)("txtVM").Text = "33000"
+            Pump()
+            Click("btnSet")
+            Click("mnuRecall")
+            Assert.Equal("33000", Text("txtVM"))
+            Assert.Equal("DRV", Text("mskUserID"))
+        End Using
+    End Sub
+End Class
