@@ -1730,7 +1730,9 @@ Module StartUpModule
 		strTitle = strTtl
 		' DialogResult and MsgBoxResult share numbers (OK 1, Cancel 2, Yes 6, No 7), so the result
 		' converts directly.
-		Return frmMDMsgBox.ShowDialog(frmSPI_Interface)
+		MDMsgBox = frmMDMsgBox.ShowDialog(frmSPI_Interface)
+		' The box disposes itself, which under Mono leaves its owner disabled.
+		frmSPI_Interface.Enabled = True
 
 	End Function
 End Module

@@ -38,13 +38,17 @@ Public Class frmDefaults
         End With
     End Sub
 
+    ' Each button closes the dialog before disposing it, so the modal loop ends and the owner is
+    ' enabled again (Mono leaves the owner disabled when a modal form is only disposed).
     Private Sub btnYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYes.Click
         bSet = 1
+        Me.Close()
         Me.Dispose()
     End Sub
 
     Private Sub btnNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNo.Click
         bSet = 0
+        Me.Close()
         Me.Dispose()
     End Sub
 End Class

@@ -4,7 +4,6 @@ Public Class frmMDMsgBox
 
     Private Sub frmMDMsgBox_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         DialogResult = MBR
-        Me.Dispose()
     End Sub
 
     Private Sub frmMDMsgBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -66,6 +66,10 @@ Module App
         For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
             f.Dispose()
         Next
+        ' No default instance made before the reset below survives it.
+        For Each f In My_("Forms").GetType().GetFields(Any)
+            If f.Name.StartsWith("m_") Then f.SetValue(My_("Forms"), Nothing)
+        Next
         For Each t In Program.GetTypes()
             If t.IsGenericTypeDefinition OrElse t.Namespace <> "SPI_Interface" Then Continue For
             For Each f In t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
@@ -121,17 +125,17 @@ Module App
 
     ''' <summary>
     ''' Answers the next window that opens over the main one (a message box or a dialog of the
-    ''' program) with act, while the program waits on it; the window's title is kept in Seen.
+    ''' program) with act, while the program waits on it; the window is kept in Seen.
     ''' </summary>
     Friend Sub WhenDialog(act As Action(Of Form))
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick,
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
-                    If f IsNot Main AndAlso f.Visible AndAlso Not f.IsDisposed Then
+                    If f.Modal AndAlso f.Visible AndAlso Not f.IsDisposed Then
                         tmr.Stop()
                         tmr.Dispose()
-                        Seen.Add(f.Text)
+                        Seen.Add(f)
                         act(f)
                         Exit For
                     End If
@@ -140,7 +144,7 @@ Module App
         tmr.Start()
     End Sub
 
-    Friend ReadOnly Seen As New List(Of String)
+    Friend ReadOnly Seen As New List(Of Form)
 
     ''' <summary>Clicks the button of a window whose caption is text.</summary>
     Friend Sub Press(f As Form, text As String)

@@ -104,7 +104,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub APortWithNothingAnsweringShowsTheCommunicationFault()
-        Using silent As New Drive("sleep 600", {})
+        Using silent As New Drive(Nothing, "sleep 600", {})
             Connect(silent)
             Assert.StartsWith("Could not establish communications", Ctl(Of Label)("lblMessage").Text)
             Assert.False(Ctl(Of ToolStripMenuItem)("mnuRecall").Enabled)

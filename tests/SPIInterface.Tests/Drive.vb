@@ -23,13 +23,19 @@ Friend Class Drive
 
     ''' <summary>Starts the stand-in with its command line (identity, version, options).</summary>
     Friend Sub New(ParamArray args() As String)
-        Me.New(Nothing, args)
+        Me.New(Nothing, Nothing, args)
     End Sub
 
-    ''' <summary>With a command of its own in place of the stand-in (socat's EXEC).</summary>
-    Friend Sub New(command As String, args() As String)
-        LinkNumber += 1
-        Port = "/dev/ttyUSB" & LinkNumber
+    ''' <summary>
+    ''' On a port of its own, or on port (a board swapped on the same cable); with command in
+    ''' place of the stand-in (socat's EXEC) when given.
+    ''' </summary>
+    Friend Sub New(port As String, command As String, args() As String)
+        If port Is Nothing Then
+            LinkNumber += 1
+            port = "/dev/ttyUSB" & LinkNumber
+        End If
+        Me.Port = port
         Dim info As New ProcessStartInfo("bash") With {.UseShellExecute = False, .RedirectStandardError = command Is Nothing}
         If command Is Nothing Then
             info.Arguments = String.Format("""{0}"" {1} {2}", Path.Combine(Root, "stubs", "drive", "start-drive.sh"), Port, String.Join(" ", args))

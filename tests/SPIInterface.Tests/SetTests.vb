@@ -134,4 +134,94 @@ Public Class SetTests
             Assert.Equal("DRV", Text("mskUserID"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheFullScaleUnitLabelSwitchesCountsAndVolts()
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive)
+            Click("lblFS_Units")
+            Assert.Equal(4.883D, Math.Round(Number("nudFS"), 3))
+            Assert.Equal("Volts", Text("lblFS_Units"))
+            Click("lblFS_Units")
+            Assert.Equal(1000D, Number("nudFS"))
+            Assert.Equal("Cts", Text("lblFS_Units"))
+            Assert.Equal(Drawing.Color.Black, Ctl(Of NumericUpDown)("nudFS").ForeColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnOutOfRangeValueIsRedAndBlocksSet()
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive)
+            Ctl(Of TextBox)("txtVM").Text = "9000000"
+            Pump()
+            Assert.Equal(Drawing.Color.Red, Ctl(Of TextBox)("txtVM").ForeColor)
+            Assert.False(Ctl(Of Button)("btnSet").Enabled)
+            Ctl(Of TextBox)("txtVM").Text = "40000"
+            Pump()
+            Assert.Equal(Drawing.Color.Blue, Ctl(Of TextBox)("txtVM").ForeColor)
+            Assert.True(Ctl(Of Button)("btnSet").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetAsksTheDefaultsQuestionAndKeepsItsAnswer()
+        Using drive As New Drive("U", "3.0.05")
+            Start(True)
+            Click("btnExit")
+            File.WriteAllText(Path.Combine(Settings, "SPI_Interface.INI"), "[Setup]" & vbCrLf & "SP_DFLTMSG=-1" & vbCrLf)
+            Start(False)
+            PickPort(drive.Port)
+            Click("btnConnect")
+            Ctl(Of TextBox)("txtVM").Text = "41000"
+            WhenDialog(Sub(f) Press(f, "No"))
+            Click("btnSet")
+            Assert.Equal("frmDefaults", Seen.Last().GetType().Name)
+            Assert.Equal("30000", Text("txtVM"))
+
+            Ctl(Of TextBox)("txtVM").Text = "41000"
+            WhenDialog(Sub(f)
+                           Ctl(Of CheckBox)("chkDefaults", f).Checked = True
+                           Press(f, "Yes")
+                       End Sub)
+            Click("btnSet")
+            Assert.Equal("41000", Text("txtVM"))
+            Click("btnExit")
+            Assert.Contains("SP_DFLTMSG=0", File.ReadAllText(Path.Combine(Settings, "SPI_Interface.INI")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnotherDriveFamilyOnTheCableAsksFirst()
+        Dim port As String
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive)
+            port = drive.Port
+        End Using
+        Using motor As New Drive(port, Nothing, {"M", "3.0.05"})
+            WhenDialog(Sub(f) Press(f, "No"))
+            Click("mnuRecall")
+            Assert.Equal("Drive Type Changed", Seen.Last().Text)
+            Assert.True(Main.Enabled)
+            Assert.False(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
+            Assert.Equal("30000", Text("txtVM"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPasteBetweenPartAndSerialNumber()
+        Using drive As New Drive("U", "3.0.05")
+            Connect(drive, "-P")
+            Click("mnuPN_SN")
+            Dim pn = Ctl(Of TextBox)("txtPartNumber"), sn = Ctl(Of TextBox)("txtSerialNumber")
+            pn.Focus()
+            Click("tsmSelectAll")
+            Click("tsmCopy")
+            sn.Focus()
+            sn.SelectAll()
+            Click("tsmPaste")
+            Assert.Equal("PN-1234", sn.Text)
+            Assert.Equal(Drawing.Color.Blue, sn.ForeColor)
+        End Using
+    End Sub
 End Class
