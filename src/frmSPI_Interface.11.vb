@@ -87,8 +87,10 @@ Partial Public Class frmSPI_Interface
             Select Case iMDrive_Type
                 Case 1
                     MD_WriteSetupInfo()
+                    Add_FileHistory(strMD_SetupFile)
                 Case 2
                     SPC_WriteSetupInfo()
+                    Add_FileHistory(strSPC_SetupFile)
             End Select
         End If
 

@@ -686,9 +686,11 @@ Partial Public Class frmSPI_Interface
         If iMDrive_Type = 1 Then
             strMD_SetupFile = strStart_Dir & "\MotorSetup.mot"
             MD_WriteSetupInfo()
+            Add_FileHistory(strMD_SetupFile)
         ElseIf iMDrive_Type = 2 Then
             strSPC_SetupFile = strStart_Dir & "\SpeedControl.OSC"
             SPC_WriteSetupInfo()
+            Add_FileHistory(strSPC_SetupFile)
         End If
 
     End Sub
@@ -710,8 +712,10 @@ Partial Public Class frmSPI_Interface
         If result = DialogResult.Yes Then
             If iMDrive_Type = 1 Then
                 MD_GetSetupInfo()
+                Add_FileHistory(strMD_SetupFile)
             ElseIf iMDrive_Type = 2 Then
                 SPC_GetSetupInfo()
+                Add_FileHistory(strSPC_SetupFile)
             End If
         End If
 

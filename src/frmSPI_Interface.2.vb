@@ -16,6 +16,7 @@ Partial Public Class frmSPI_Interface
             lSPI_Top = Me.Top
         End If
         WriteIniInfo()
+        SPI_WriteIniInfo(iMDrive_Type)
 
         Comm.Close()
         Me.Close()
@@ -39,6 +40,7 @@ Partial Public Class frmSPI_Interface
 
         Reset_Units()
         GetIniInfo()
+        SPI_GetIniInfo(iMDrive_Type)
 
         ' -1 for both values means no saved position, so the form is centered.
         If lSPI_Left = -1 And lSPI_Top = -1 Then
@@ -128,6 +130,7 @@ Partial Public Class frmSPI_Interface
                         mnu = New System.Windows.Forms.ToolStripMenuItem
                         mnu.Text = strFile_History(y + z)
                         mnu.Name = y.ToString
+                        AddHandler mnu.Click, AddressOf mnuFileHistory_Click
 
                         iDrop.Add(mnu)
                     Else
@@ -154,6 +157,43 @@ Partial Public Class frmSPI_Interface
         iDrop = Nothing
 
         On Error GoTo 0
+    End Sub
+
+    ''' <summary>
+    ''' Puts a setup file at the top of the recent-file list, once, keeping at most
+    ''' MAX_FILEHISTORY_CT entries, and shows the list.
+    ''' </summary>
+    Friend Sub Add_FileHistory(ByVal strFile As String)
+        Dim lstFiles As New List(Of String) From {strFile}
+        Dim y As Integer
+
+        For y = 1 To iFile_History_Ct
+            If strFile_History(y) <> strFile Then lstFiles.Add(strFile_History(y))
+        Next
+        iFile_History_Ct = Math.Min(lstFiles.Count, MAX_FILEHISTORY_CT)
+        ReDim strFile_History(iFile_History_Ct)
+        For y = 1 To iFile_History_Ct
+            strFile_History(y) = lstFiles(y - 1)
+        Next
+        Fill_FileHistory()
+    End Sub
+
+    ''' <summary>
+    ''' Opens a recent setup file as File > Open does with that file chosen.
+    ''' </summary>
+    Private Sub mnuFileHistory_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim strFile As String = CType(sender, ToolStripMenuItem).Text
+
+        If iMDrive_Type = 1 Then
+            strMD_SetupFile = strFile
+            MD_GetSetupInfo()
+        ElseIf iMDrive_Type = 2 Then
+            strSPC_SetupFile = strFile
+            SPC_GetSetupInfo()
+        Else
+            Exit Sub
+        End If
+        Add_FileHistory(strFile)
     End Sub
 
     Private Sub Reset_Units()

@@ -119,6 +119,10 @@ Module iniFactory
         .nudS_WTemp.Value = GetIniInt(strSection, "WARNTEMP", "80")
         lAVG(0) = GetIniLng(strSection, "ADC_FILTER", "1")
         lAverage(0) = lAVG(0)
+        .nudFS.Value = lFS(0)
+        .nudC.Value = lCtr(0)
+        .nudDB.Value = lDBd(0)
+        .nudInpFilter.Value = lAVG(0)
 
         lFS(1) = GetIniLng(strSection, "FullScale2", "1023")
         lFullScale(1) = lFS(1)

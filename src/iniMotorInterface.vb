@@ -48,8 +48,8 @@ Module iniMotorInterface
         .cboM_ClockType.SelectedIndex = GetIniInt(strSection, "CLKTYP", "0")
         .cboM_ClockIOF.SelectedIndex = GetIniInt(strSection, "CLKIOF", "2")
         .nudM_WTemp.Value = GetIniInt(strSection, "WARNTMP", "80")
-        ' A nonzero value checks the active-low button; 0 only unchecks it.
-        .rbtnM_EN_Low.Checked = CBool(GetIniInt(strSection, "ENABLE", "1"))
+        ' A nonzero value checks the active-low button; 0 checks the active-high one.
+        If CBool(GetIniInt(strSection, "ENABLE", "1")) Then .rbtnM_EN_Low.Checked = True Else .rbtnM_EN_High.Checked = True
 
         If bShow_PWMs = True Then
           .txtMSK.Text = GetIniString(strSection, "PWMMSK", "102")

@@ -116,8 +116,8 @@ Module iniSpeedControl
                 ' because the writer saves the arrays, not the controls.
                 lFS(0) = GetIniLng(sSect, "FullScale", "1023")
                 .nudFS.Value = lFS(0)
-                lCenter(0) = GetIniLng(sSect, "Center", "0")
-                .nudC.Value = lCenter(0)
+                lCtr(0) = GetIniLng(sSect, "Center", "0")
+                .nudC.Value = lCtr(0)
                 lDBd(0) = GetIniLng(sSect, "DB", "1")
                 .nudDB.Value = lDBd(0)
                 .cboS_MSEL.Text = GetIniString(sSect, "MSEL", .cboS_MSEL.Text)
@@ -132,12 +132,12 @@ Module iniSpeedControl
                 End If
 
                 If (iINP_Mode And eAnalogInput.A1_0_20mA) <> 0 Then
-                    ' Within the current range, bit value 8 set selects 0-20 mA and clear selects
-                    ' 4-20 mA.
+                    ' Within the current range, bit value 8 set selects 4-20 mA and clear selects
+                    ' 0-20 mA.
                     If (iINP_Mode And 8) Then
-                        .rbtnA1_0_20.Checked = True
-                    Else
                         .rbtnA1_4_20.Checked = True
+                    Else
+                        .rbtnA1_0_20.Checked = True
                     End If
                 Else '20mA Off
                     If (iINP_Mode And eAnalogInput.A1_0_10V) Then
@@ -165,20 +165,20 @@ Module iniSpeedControl
                 .nudS_WTemp.Value = GetIniInt(sSect, "WARNTEMP", "80")
 
                 'ADC filter, speed range
-                lAverage(0) = GetIniString(sSect, "ADC_FILTER", "1")
+                lAVG(0) = GetIniString(sSect, "ADC_FILTER", "1")
                 .nudInpFilter.Value = GetIniInt(sSect, "ADC_FILTER", "1")
 
                 ' Channels 2 and 3 live only in the arrays; no control shows them, so they survive
                 ' a load and save round trip only through these keys.
                 lFS(1) = GetIniLng(sSect, "FullScale2", "1023")
-                lCenter(1) = GetIniLng(sSect, "Center2", "0")
+                lCtr(1) = GetIniLng(sSect, "Center2", "0")
                 lDBd(1) = GetIniLng(sSect, "DB2", "1")
-                lAverage(1) = GetIniLng(sSect, "ADC_FILTER2", "1")
+                lAVG(1) = GetIniLng(sSect, "ADC_FILTER2", "1")
 
                 lFS(2) = GetIniLng(sSect, "FullScale3", "1023")
-                lCenter(2) = GetIniLng(sSect, "Center3", "0")
+                lCtr(2) = GetIniLng(sSect, "Center3", "0")
                 lDBd(2) = GetIniLng(sSect, "DB3", "1")
-                lAverage(2) = GetIniLng(sSect, "ADC_FILTER3", "1")
+                lAVG(2) = GetIniLng(sSect, "ADC_FILTER3", "1")
 
             End If
 
@@ -255,7 +255,7 @@ Module iniSpeedControl
                 iStat = WriteIniString(sSect, "MRC", .nudS_MRC.Value.ToString)
                 iStat = WriteIniString(sSect, "MHC", .nudS_MHC.Value.ToString)
                 iStat = WriteIniString(sSect, "FullScale", lFS(0).ToString)
-                iStat = WriteIniString(sSect, "Center", lCenter(0).ToString)
+                iStat = WriteIniString(sSect, "Center", lCtr(0).ToString)
                 iStat = WriteIniString(sSect, "DB", lDBd(0).ToString)
                 iStat = WriteIniString(sSect, "MSEL", .cboS_MSEL.Text)
 
@@ -270,12 +270,12 @@ Module iniSpeedControl
 
                 iStat = WriteIniString(sSect, "ADC_FILTER", lAVG(0).ToString)
                 iStat = WriteIniString(sSect, "FullScale2", lFS(1).ToString)
-                iStat = WriteIniString(sSect, "Center2", lCenter(1).ToString)
+                iStat = WriteIniString(sSect, "Center2", lCtr(1).ToString)
                 iStat = WriteIniString(sSect, "DB2", lDBd(1).ToString)
                 iStat = WriteIniString(sSect, "ADC_FILTER2", lAVG(1).ToString)
 
                 iStat = WriteIniString(sSect, "FullScale3", lFS(2).ToString)
-                iStat = WriteIniString(sSect, "Center3", lCenter(2).ToString)
+                iStat = WriteIniString(sSect, "Center3", lCtr(2).ToString)
                 iStat = WriteIniString(sSect, "DB3", lDBd(2).ToString)
                 iStat = WriteIniString(sSect, "ADC_FILTER3", lAVG(2).ToString)
             End If
@@ -372,7 +372,7 @@ Module iniSPI_Interface
 
     ''' <summary>
     ''' Loads the recent-file count and names into the File menu. FileCt tells how many File keys to
-    ''' read; a count of 0 leaves the menu and tssFiles as they are.
+    ''' read; File0 is the newest and lands in strFile_History(1).
     ''' </summary>
     Public Sub SPI_GetIniInfo(ByVal iType As Integer)
         Dim ct, j, iPos As Integer
@@ -399,43 +399,25 @@ Module iniSPI_Interface
 
         'File History
         strTmp = "LastOpened"
-        With frmSPI_Interface.mnuFile.DropDownItems
-            If iSPC_FileCt Then
-                frmSPI_Interface.tssFiles.Visible = True
-                ' ReDim without Preserve drops any history already in memory and gives FileCt + 1
-                ' slots.
-                ReDim strFile_History(iSPC_FileCt)
+        ' ReDim without Preserve drops any history already in memory and gives FileCt + 1
+        ' slots.
+        ReDim strFile_History(iSPC_FileCt)
 
-                'Commands Last Opened
-                For ct = 0 To iSPC_FileCt - 1
-                    strFile_History(ct) = GetIniString(strTmp, "File" & Format(ct, ""), "")
-                    If iPos < 7 + j Then
-                        iPos = 7 + j
-                        mnuFItem.Text = strFile_History(j + ct)
-                        mnuFItem.Name = j.ToString
-                        .Add(mnuFItem)
-                    Else
-                        .Item(7 + j).Text = strFile_History(j + ct)
-                        .Item(7 + j).Name = j.ToString
-                    End If
-
-                    ' An entry whose file no longer exists stays in the menu but is disabled.
-                    If File.Exists(strFile_History(j)) Then
-                        .Item(7 + j).Enabled = True
-                    Else
-                        .Item(7 + j).Enabled = False
-                    End If
-                    .Item(7 + j).Visible = True
-                Next ct
-            End If
-        End With
+        'Commands Last Opened
+        For ct = 0 To iSPC_FileCt - 1
+            strFile_History(ct + 1) = GetIniString(strTmp, "File" & Format(ct, ""), "")
+        Next ct
+        iFile_History_Ct = iSPC_FileCt
+        ' An entry whose file no longer exists stays in the menu but is disabled.
+        frmSPI_Interface.Fill_FileHistory()
 
         On Error GoTo 0
 
     End Sub
 
     ''' <summary>
-    ''' Recreates the recent-file ini with empty sections, then writes the count and the list.
+    ''' Writes the recent-file count and list into the settings file, which WriteIniInfo has just
+    ''' recreated with its sections.
     ''' </summary>
     Public Sub SPI_WriteIniInfo(ByVal iType As Integer)
         Dim ct, j, iStat As Integer
@@ -449,25 +431,14 @@ Module iniSPI_Interface
         sDir = CurDir()
         ChDir(strStart_Dir)   'for VB6 save ini files in executable directory
 
-        Backup_File(strSPC_IniFile)
-
-        j = FreeFile()
-        FileOpen(iINI_FileNum, strSPC_IniFile, OpenMode.Output)
-
-        PrintLine(j, "[SPI Interface]")
-        PrintLine(j)
-        PrintLine(j, "[Setup]")
-        PrintLine(j)
-        PrintLine(j, "[LastOpened]")
-        FileClose(j)
-
-        strIniFileName = strSPC_IniFile
+        strIniFileName = strINI_FileName
 
         strTmp = "SPI Interface"
         iStat = WriteIniString(strTmp, "Ver", strVersion)
 
         strTmp = "Setup"
         ' Must equal the number of File keys written below; the reader reads exactly this many.
+        iSPC_FileCt = iFile_History_Ct
         iStat = WriteIniString(strTmp, "FileCt", Format(iSPC_FileCt, ""))
 
         strTmp = "LastOpened"
@@ -476,7 +447,7 @@ Module iniSPI_Interface
         If iSPC_FileCt Then
             ' Keys run File0 to File(n-1); with a count of 3 they are File0, File1 and File2.
             For ct = 0 To iSPC_FileCt - 1
-                iStat = WriteIniString(strTmp, "File" & Format(ct, ""), strFile_History(ct))
+                iStat = WriteIniString(strTmp, "File" & Format(ct, ""), strFile_History(ct + 1))
             Next ct
         End If
 

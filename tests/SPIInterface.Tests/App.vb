@@ -77,6 +77,7 @@ Module App
             Next
             If t.TypeInitializer IsNot Nothing Then t.TypeInitializer.Invoke(Nothing, Nothing)
         Next
+        Answers.Clear()
         If fresh OrElse AppData Is Nothing Then
             AppData = Path.Combine(Path.GetTempPath(), "spi-test-" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(AppData)
@@ -116,6 +117,25 @@ Module App
         Pump()
     End Sub
 
+    ''' <summary>Releases the mouse over a menu item (File > Save and Save As act on it).</summary>
+    Friend Sub MouseUp(name As String)
+        Dim item = Ctl(Of ToolStripItem)(name)
+        item.GetType().GetMethod("OnMouseUp", Any).Invoke(item, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' Stands in for the person at the program's next file dialog: names the file and accepts.
+    ''' </summary>
+    Friend Sub WhenFileDialog(dialog As String, file As String)
+        WhenDialog(Sub(f)
+                       Dim fd = Ctl(Of FileDialog)(dialog)
+                       Dim part = Function(name As String) GetType(FileDialog).GetField(name, Any).GetValue(fd)
+                       DirectCast(part("fileNameComboBox"), ComboBox).Text = file
+                       DirectCast(part("openSaveButton"), Button).PerformClick()
+                   End Sub)
+    End Sub
+
     ''' <summary>Picks the first port in the list, as the user does before Connect.</summary>
     Friend Sub PickPort(Optional port As String = Nothing)
         Dim cbo = Ctl(Of ComboBox)("cboUSB")
@@ -125,25 +145,32 @@ Module App
 
     ''' <summary>
     ''' Answers the next window that opens over the main one (a message box or a dialog of the
-    ''' program) with act, while the program waits on it; the window is kept in Seen.
+    ''' program) with act, while the program waits on it; answers queue up in order, and each
+    ''' window answered is kept in Seen.
     ''' </summary>
     Friend Sub WhenDialog(act As Action(Of Form))
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick,
+        Answers.Enqueue(act)
+        If Watcher IsNot Nothing Then Return
+        Watcher = New Timer With {.Interval = 50}
+        AddHandler Watcher.Tick,
             Sub()
+                ' A dialog answered is passed over until it has gone (a file dialog's window comes back).
+                If Answered IsNot Nothing AndAlso (Answered.IsDisposed OrElse Not Answered.Visible) Then Answered = Nothing
                 For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
-                    If f.Modal AndAlso f.Visible AndAlso Not f.IsDisposed Then
-                        tmr.Stop()
-                        tmr.Dispose()
+                    If Answers.Count > 0 AndAlso f.Modal AndAlso f.Visible AndAlso Not f.IsDisposed AndAlso f IsNot Answered Then
+                        Answered = f
                         Seen.Add(f)
-                        act(f)
+                        Answers.Dequeue()(f)
                         Exit For
                     End If
                 Next
             End Sub
-        tmr.Start()
+        Watcher.Start()
     End Sub
 
+    Private Watcher As Timer
+    Private Answered As Form
+    Private ReadOnly Answers As New Queue(Of Action(Of Form))
     Friend ReadOnly Seen As New List(Of Form)
 
     ''' <summary>Clicks the button of a window whose caption is text.</summary>
