@@ -5,8 +5,8 @@
 ''' socat on a pseudo-terminal (start-drive.sh). Command line:
 '''   DriveStandIn LETTER VERSION [sweep=N]
 ''' LETTER is the identity (U u S s speed control, M F H L l h motor interface), VERSION as
-''' 3.0.05 (sent as the bytes 30 05); sweep=N: the A2D input sweeps its range for the first N
-''' readings, then rests at its center with a little spread.
+''' 3.0.05 (sent as the bytes 30 05); sweep=N: the A2D input swings over its range for the
+''' first N readings (20 by default), then rests at its center with a little spread.
 ''' </summary>
 Module DriveStandIn
     Private Identity As Byte
@@ -25,7 +25,7 @@ Module DriveStandIn
         VerLo = Convert.ToByte(v(2), 16)
         Rev = CInt(v(0)) * 1000 + CInt(v(1)) * 100 + CInt(v(2))
         Speed = "UuSs".Contains(ChrW(Identity))
-        SweepReads = 60
+        SweepReads = 20
         For Each a In args
             If a.StartsWith("sweep=") Then SweepReads = CInt(a.Substring(6))
         Next
@@ -140,14 +140,14 @@ Module DriveStandIn
         image(fault) = CByte(image(fault) And Not 4)
     End Sub
 
-    ''' <summary>The A2D input: a sweep over its range, then its center with a little spread.</summary>
+    ''' <summary>
+    ''' The A2D input: swung between 100 and 900 for the first SweepReads readings, then held at
+    ''' 600 with a spread of 596 to 604 (a mean of 600 over every five readings).
+    ''' </summary>
     Private Function A2D() As Integer
         A2DReads += 1
-        If A2DReads <= SweepReads Then
-            Dim phase = A2DReads Mod 40
-            Return 100 + If(phase < 20, phase, 40 - phase) * 40
-        End If
-        Return 512 + (A2DReads Mod 5) - 2
+        If A2DReads <= SweepReads Then Return If(A2DReads Mod 2 = 0, 900, 100)
+        Return 596 + (A2DReads Mod 5) * 2
     End Function
 
     Private Sub Put(page As Integer, at As Integer, ParamArray values() As Integer)

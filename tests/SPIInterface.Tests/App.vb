@@ -136,6 +136,16 @@ Module App
                    End Sub)
     End Sub
 
+    ''' <summary>Does act once, ms milliseconds from now, while the program runs.</summary>
+    Friend Sub After(ms As Integer, act As Action)
+        Dim tmr As New Timer With {.Interval = ms}
+        AddHandler tmr.Tick, Sub()
+                                 tmr.Dispose()
+                                 act()
+                             End Sub
+        tmr.Start()
+    End Sub
+
     ''' <summary>Picks the first port in the list, as the user does before Connect.</summary>
     Friend Sub PickPort(Optional port As String = Nothing)
         Dim cbo = Ctl(Of ComboBox)("cboUSB")
