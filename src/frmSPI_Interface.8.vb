@@ -491,6 +491,8 @@ Partial Public Class frmSPI_Interface
                 Timer1.Stop()
                 bDone = True
                 bAbort = True
+                ' Timer1 no longer ticks, so a Delay_MSec waiting on it is ended here.
+                bDelayDone = True
                 ' Both timers are stopped before the flags are set so no further tick runs.
                 ' DoEvents then handles queued messages so code polling bDone and bAbort sees
                 ' them.

@@ -63,12 +63,13 @@ Module App
     ''' (kept across starts unless fresh), the command line, and the main window shown.
     ''' </summary>
     Friend Sub Start(fresh As Boolean, ParamArray args() As String)
-        For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
-            f.Dispose()
-        Next
-        ' No default instance made before the reset below survives it.
+        ' The last run's windows close, and no default instance made before the reset below
+        ' survives it.
         For Each f In My_("Forms").GetType().GetFields(Any)
-            If f.Name.StartsWith("m_") Then f.SetValue(My_("Forms"), Nothing)
+            If Not f.Name.StartsWith("m_") Then Continue For
+            Dim form = TryCast(f.GetValue(My_("Forms")), Form)
+            If form IsNot Nothing AndAlso Not form.IsDisposed Then form.Dispose()
+            f.SetValue(My_("Forms"), Nothing)
         Next
         For Each t In Program.GetTypes()
             If t.IsGenericTypeDefinition OrElse t.Namespace <> "SPI_Interface" Then Continue For
