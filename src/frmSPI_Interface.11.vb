@@ -265,6 +265,7 @@ Partial Public Class frmSPI_Interface
         lblFault.Visible = True
         cboFault.Visible = True
         MainMenu.Enabled = True
+        bUPGRADE = False
         btnConnect_Click(Nothing, Nothing)
 
     End Sub

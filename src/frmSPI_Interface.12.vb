@@ -91,6 +91,17 @@ Partial Public Class frmSPI_Interface
                 End If
 
                 Call End_UpGd()
+                ' The PWM values saved for this serial number before the upgrade go back into the
+                ' Motor Settings view, marked for Set.
+                If bReconnect And bMForce Then
+                    bReconnect = False
+                    mnuMotor_Click(Nothing, Nothing)
+                    UPGD_Get_PWM_Info()
+                    txtMSK.Text = iTmpMSK.ToString
+                    nudPER.Value = iTmpPER
+                    txtSFRQ.Text = iTmpSFRQ.ToString
+                    txtCTL.Text = iTmpCTL.ToString
+                End If
             End If
         End If
 
@@ -107,7 +118,8 @@ Partial Public Class frmSPI_Interface
         Dim lTimer As Double
 
         On Error Resume Next
-        bUPGRADE_Drive = True
+        ' Only a file sent through to its end-of-file record counts as upgraded.
+        bUPGRADE_Drive = False
         ReDim SPI_Output(0 To 100)
         ReDim SPI_Input(0 To 100)
         bUpgrading = True
@@ -248,6 +260,7 @@ Partial Public Class frmSPI_Interface
 
                             If lVal = 1 Then
                                 txtUpgdMsg.Text = "Done"
+                                bUPGRADE_Drive = True
                                 strComm_Str = ""
                                 Exit While
                             End If

@@ -617,9 +617,9 @@ Partial Public Class frmSPI_Interface
                 iTmpCTL = 0
                 If (iGetSettings(False, 34) = 0) Then
                     sString = ""
-                    ' The serial number comes from bytes 39-53. Bytes of 255 are dropped, and an
-                    ' all-255 result keeps "No SN".
-                    For lPlace = 39 To 53
+                    ' The serial number comes from bytes 39-53, or 36-50 in a speed control's
+                    ' layout. Bytes of 255 are dropped, and an all-255 result keeps "No SN".
+                    For lPlace = If(iMDrive_Type = 2, 36, 39) To If(iMDrive_Type = 2, 50, 53)
                         If (SPI_Input(lPlace) <> 255) Then sString = sString & Chr(SPI_Input(lPlace))
                     Next
 

@@ -40,7 +40,6 @@ Module iniSN_PWM_Settings
 
 
     ChDir(strStart_Dir)
-    Backup_File(strSN_PWM_InfoFile)
 
     ' The header and Ver are written only for a new file, so an existing file keeps every other
     ' serial's section.

@@ -3,10 +3,16 @@
 ''' program's request frames (DLE 01 L W0..W(L-1) DLE EOT) on stdin and writes one reply frame per
 ''' request on stdout, in one write, answering from settings it keeps in memory. Run it behind
 ''' socat on a pseudo-terminal (start-drive.sh). Command line:
-'''   DriveStandIn LETTER VERSION [sweep=N]
+'''   DriveStandIn LETTER VERSION [sweep=N] [blank] [stopafter=N]
 ''' LETTER is the identity (U u S s speed control, M F H L l h motor interface), VERSION as
 ''' 3.0.05 (sent as the bytes 30 05); sweep=N: the A2D input swings over its range for the
 ''' first N readings (20 by default), then rests at its center with a little spread.
+''' The board's bootloader: entered on the unlock command (&amp;H8A with the code 2956102), or
+''' at start with "blank" (a board with no program, answering '$'); it answers the "::"
+''' commands and the Intel HEX lines of an upgrade, takes the new version and identity from
+''' the FF60 and FF70 records, and starts the application again on "::r" (or on the program's
+''' reset packet, a write that is no "::" command or HEX line). stopafter=N: the board stops
+''' answering at the HEX line after the first N. Erasing ("::e") puts the PWM settings back to their defaults.
 ''' </summary>
 Module DriveStandIn
     Private Identity As Byte
@@ -17,6 +23,13 @@ Module DriveStandIn
     Private ReadOnly Pages As New Dictionary(Of Integer, Byte())
     Private A2DReads, SweepReads As Integer
     Private VelReads As Integer
+    ' The bootloader: on, its status byte, the data of its last command, the serial number.
+    Private Boot As Boolean
+    Private BootStatus As Byte
+    Private BootData As Byte() = {}
+    Private Const Serial As String = "SN0001"
+    Private NewVerHi, NewVerLo, NewIdentity As Byte
+    Private HexLines As Integer, StopAfter As Integer = -1, Stopped As Boolean
 
     Sub Main(args() As String)
         Identity = AscW(args(0)(0))
@@ -28,7 +41,11 @@ Module DriveStandIn
         SweepReads = 20
         For Each a In args
             If a.StartsWith("sweep=") Then SweepReads = CInt(a.Substring(6))
+            If a.StartsWith("stopafter=") Then StopAfter = CInt(a.Substring(10))
+            If a = "blank" Then Boot = True
         Next
+        NewVerHi = VerHi : NewVerLo = VerLo : NewIdentity = Identity
+        If Boot Then VerHi = &HFF : VerLo = &HFF   ' no program: no version
         FillPages()
 
         Dim input = Console.OpenStandardInput(), output = Console.OpenStandardOutput()
@@ -36,7 +53,8 @@ Module DriveStandIn
         Do
             Dim request = ReadFrame(input)
             If request Is Nothing Then Exit Do
-            Dim reply = Answer(request)
+            Dim reply = If(Boot, BootAnswer(request), Answer(request))
+            If reply Is Nothing Then Continue Do
             output.Write(reply, 0, reply.Length)
             output.Flush()
         Loop
@@ -86,11 +104,96 @@ Module DriveStandIn
                 Store(w)
         End Select
         r(1) = Identity
-        Dim frame As New List(Of Byte) From {&H10, 1, CByte(w.Length)}
-        frame.AddRange(r)
-        frame.AddRange({CByte(&H10), CByte(4)})
-        Return frame.ToArray()
+        ' The unlock command starts the bootloader after this reply.
+        If cmd = &H8A AndAlso Text(w).Contains("2956102") Then Boot = True
+        Return Frame(r)
     End Function
+
+    Private Function Frame(r() As Byte) As Byte()
+        Dim f As New List(Of Byte) From {&H10, 1, CByte(r.Length)}
+        f.AddRange(r)
+        f.AddRange({CByte(&H10), CByte(4)})
+        Return f.ToArray()
+    End Function
+
+    ''' <summary>The text of an upgrade packet: command, characters, checksum, 0D FF FF.</summary>
+    Private Function Text(w() As Byte) As String
+        Dim sb As New Text.StringBuilder
+        For p = 1 To w.Length - 5
+            If w(p) <> 0 Then sb.Append(ChrW(w(p)))
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The bootloader's reply: '$', the application type, its status, then the data of its last
+    ''' command. Nothing once it has stopped answering.
+    ''' </summary>
+    Private Function BootAnswer(w() As Byte) As Byte()
+        Dim t = If(w(0) = &H80, Text(w), "")
+        If HexLines = StopAfter AndAlso t.StartsWith(":") AndAlso Not t.StartsWith("::") Then Stopped = True
+        If Stopped Then Return Nothing
+        Dim r(w.Length - 1) As Byte
+        If w(0) = &H80 Then
+            If t = ":ZensaTec" Then
+                BootStatus = 0
+            ElseIf t.StartsWith("::") Then
+                BootStatus = 0
+                Select Case t
+                    Case "::v" : BootData = {VerHi, VerLo}
+                    Case "::c" : BootData = Encoding("0003" & "0001")
+                    Case "::s" : BootData = Encoding(Serial)
+                    Case "::r" : Restart()
+                    Case "::e" : Put(&H61, 4, &H66, 90, &HAA, &H2E)   ' erased: default PWM values
+                    Case Else : BootData = {}
+                End Select
+            ElseIf t.StartsWith(":") Then
+                BootStatus = HexLine(t)
+            Else
+                Restart()
+            End If
+        End If
+        r(0) = &H24
+        r(1) = &H24
+        If r.Length > 2 Then r(2) = 1
+        If r.Length > 3 Then r(3) = BootStatus
+        Array.Copy(BootData, 0, r, 4, Math.Max(0, Math.Min(BootData.Length, r.Length - 4)))
+        Return Frame(r)
+    End Function
+
+    Private Function Encoding(s As String) As Byte()
+        Return s.Select(Function(c) CByte(AscW(c))).ToArray()
+    End Function
+
+    ''' <summary>Takes one Intel HEX line; 0 when it is good, &amp;HC3 (bad HEX record) when not.</summary>
+    Private Function HexLine(t As String) As Byte
+        HexLines += 1
+        Dim bytes As New List(Of Byte)
+        Try
+            For i = 1 To t.Length - 2 Step 2
+                bytes.Add(Convert.ToByte(t.Substring(i, 2), 16))
+            Next
+        Catch ex As FormatException
+            Return &HC3
+        End Try
+        If bytes.Count < 5 OrElse bytes.Count <> bytes(0) + 5 OrElse (bytes.Sum(Function(b) CInt(b)) And &HFF) <> 0 Then Return &HC3
+        Dim address = bytes(1) * 256 + bytes(2)
+        If bytes(3) = 0 AndAlso address = &HFF60 Then NewVerHi = bytes(4) : NewVerLo = bytes(5)
+        If bytes(3) = 0 AndAlso address = &HFF70 Then NewIdentity = bytes(4)
+        Return 0
+    End Function
+
+    ''' <summary>Leaves the bootloader and runs the (new) application.</summary>
+    Private Sub Restart()
+        Boot = False
+        VerHi = NewVerHi : VerLo = NewVerLo
+        If NewIdentity <> Identity Then
+            Identity = NewIdentity
+            Speed = "UuSs".Contains(ChrW(Identity))
+            FillPages()
+        End If
+        Rev = (VerHi \ 16) * 1000 + (VerHi And 15) * 100 + (VerLo \ 16) * 10 + (VerLo And 15)
+    End Sub
 
     ''' <summary>
     ''' Where a write lands in its read page: the page, the offset from payload byte p to reply byte

@@ -52,6 +52,12 @@ Module App
         Return GetType(SPI_Interface.frmSPI_Interface).GetMethod(name, Any).Invoke(Main, args)
     End Function
 
+    ''' <summary>Calls a routine of the main window, started with no drive.</summary>
+    Friend Function RunFormStatic(name As String, ParamArray args() As Object) As Object
+        If Main.IsDisposed OrElse Not Main.Visible Then Start(True)
+        Return RunForm(name, args)
+    End Function
+
     ''' <summary>A control or component of a form, by its name in the designer.</summary>
     Friend Function Ctl(Of T)(name As String, Optional form As Form = Nothing) As T
         Dim f As Form = If(form, Main)
