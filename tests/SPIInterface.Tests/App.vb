@@ -153,6 +153,30 @@ Module App
         tmr.Start()
     End Sub
 
+    ''' <summary>A fresh start with args, then Connect to the drive stand-in's port.</summary>
+    Friend Sub Connect(drive As Drive, ParamArray args() As String)
+        Start(True, args)
+        PickPort(drive.Port)
+        Click("btnConnect")
+    End Sub
+
+    ''' <summary>The program started again with its settings kept, then Connect.</summary>
+    Friend Sub Reconnect(drive As Drive)
+        Start(False)
+        PickPort(drive.Port)
+        Click("btnConnect")
+    End Sub
+
+    ''' <summary>The text of a control of the main window.</summary>
+    Friend Function Text(name As String) As String
+        Return Ctl(Of Control)(name).Text
+    End Function
+
+    ''' <summary>A spinner of the main window.</summary>
+    Friend Function Nud(name As String) As NumericUpDown
+        Return Ctl(Of NumericUpDown)(name)
+    End Function
+
     ''' <summary>Picks the first port in the list, as the user does before Connect.</summary>
     Friend Sub PickPort(Optional port As String = Nothing)
         Dim cbo = Ctl(Of ComboBox)("cboUSB")

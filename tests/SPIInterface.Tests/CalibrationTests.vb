@@ -2,16 +2,11 @@
 <Collection("Program")>
 Public Class CalibrationTests
 
-    Private Shared Function Nud(name As String) As NumericUpDown
-        Return Ctl(Of NumericUpDown)(name)
-    End Function
 
     <Fact>
     Public Sub CalibrateThenSet()
         Using drive As New Drive("U", "3.0.05", "sweep=10")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             After(3000, Sub() Click("btnSet"))
             Click("mnuInitialize")
             ' Swung 100..900, held at 600 with 596..604: C = 600, DB = 8, FS = 600 + min(300, 500).
@@ -32,9 +27,7 @@ Public Class CalibrationTests
     <Fact>
     Public Sub ExitDuringTheFirstPhaseAborts()
         Using drive As New Drive("U", "3.0.05")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             After(1000, Sub() Click("btnExit"))
             Click("mnuInitialize")
             Assert.Equal(1000D, Nud("nudFS").Value)

@@ -2,11 +2,6 @@
 <Collection("Program")>
 Public Class ConnectTests
 
-    Private Shared Sub Connect(drive As Drive, ParamArray args() As String)
-        Start(True, args)
-        PickPort(drive.Port)
-        Click("btnConnect")
-    End Sub
 
     <Fact>
     Public Sub SpeedControlShowsItsSettings()

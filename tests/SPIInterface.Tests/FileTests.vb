@@ -2,19 +2,8 @@
 <Collection("Program")>
 Public Class FileTests
 
-    Private Shared Sub Connect(drive As Drive, Optional fresh As Boolean = True)
-        Start(fresh)
-        PickPort(drive.Port)
-        Click("btnConnect")
-    End Sub
 
-    Private Shared Function Text(name As String) As String
-        Return Ctl(Of Control)(name).Text
-    End Function
 
-    Private Shared Function Nud(name As String) As NumericUpDown
-        Return Ctl(Of NumericUpDown)(name)
-    End Function
 
     <Fact>
     Public Sub SpeedControlSetupRoundTrips()
@@ -46,7 +35,7 @@ Public Class FileTests
             Assert.Equal(Drawing.Color.Blue, Ctl(Of TextBox)("txtVM").ForeColor)
 
             Click("btnSet")
-            Connect(drive, False)
+            Reconnect(drive)
             Assert.Equal("35000", Text("txtVM"))
             Assert.Equal(300D, Nud("nudC").Value)
         End Using
@@ -110,7 +99,7 @@ Public Class FileTests
             Click("btnExit")
 
             File.Delete(a)
-            Connect(drive, False)
+            Reconnect(drive)
             Assert.Equal({a, b}, entries().Select(Function(i) i.Text))
             Assert.False(entries()(0).Enabled)
             Assert.True(entries()(1).Enabled)

@@ -2,19 +2,8 @@
 <Collection("Program")>
 Public Class SetTests
 
-    Private Shared Sub Connect(drive As Drive, ParamArray args() As String)
-        Start(True, args)
-        PickPort(drive.Port)
-        Click("btnConnect")
-    End Sub
 
-    Private Shared Function Text(name As String) As String
-        Return Ctl(Of Control)(name).Text
-    End Function
 
-    Private Shared Function Number(name As String) As Decimal
-        Return Ctl(Of NumericUpDown)(name).Value
-    End Function
 
     <Fact>
     Public Sub SpeedControlSetSendsTheEditedSettings()
@@ -31,17 +20,15 @@ Public Class SetTests
             Click("btnSet")
             Assert.Equal(Drawing.Color.Black, Ctl(Of TextBox)("txtVM").ForeColor)
             Assert.Equal("45000", Text("txtVM"))
-            Assert.Equal(55D, Number("nudS_MRC"))
+            Assert.Equal(55D, Nud("nudS_MRC").Value)
             Assert.True(Ctl(Of RadioButton)("rbtnA1_0_10").Checked)
             Assert.Equal("None", Text("cboFault"))
 
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             Assert.Equal("45000", Text("txtVM"))
-            Assert.Equal(55D, Number("nudS_MRC"))
+            Assert.Equal(55D, Nud("nudS_MRC").Value)
             Assert.Equal("500000", Text("txtA"))
-            Assert.Equal(1000D, Number("nudFS"))
+            Assert.Equal(1000D, Nud("nudFS").Value)
             Assert.True(Ctl(Of RadioButton)("rbtnA1_0_10").Checked)
             Assert.True(Ctl(Of CheckBox)("chkInvDir").Checked)
             ' A drive whose invert bits are set can be edited and set again.
@@ -63,15 +50,13 @@ Public Class SetTests
             Pump()
             Assert.Equal(Drawing.Color.Blue, Ctl(Of NumericUpDown)("nudM_MRC").ForeColor)
             Click("btnSet")
-            Assert.Equal(45D, Number("nudM_MRC"))
+            Assert.Equal(45D, Nud("nudM_MRC").Value)
 
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
-            Assert.Equal(45D, Number("nudM_MRC"))
-            Assert.Equal(12D, Number("nudM_MHC"))
+            Connect(drive)
+            Assert.Equal(45D, Nud("nudM_MRC").Value)
+            Assert.Equal(12D, Nud("nudM_MHC").Value)
             Assert.True(Ctl(Of RadioButton)("rbtnM_CW").Checked)
-            Assert.Equal(700D, Number("nudM_HCDT"))
+            Assert.Equal(700D, Nud("nudM_HCDT").Value)
         End Using
     End Sub
 
@@ -83,10 +68,8 @@ Public Class SetTests
             Pump()
             Assert.Equal(Drawing.Color.Blue, Ctl(Of NumericUpDown)("nudM_WTemp").ForeColor)
             Click("btnSet")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
-            Assert.Equal(60D, Number("nudM_WTemp"))
+            Connect(drive)
+            Assert.Equal(60D, Nud("nudM_WTemp").Value)
             Assert.Equal(Drawing.Color.Black, Ctl(Of NumericUpDown)("nudM_MRC").ForeColor)
         End Using
     End Sub
@@ -103,7 +86,7 @@ Public Class SetTests
             Ctl(Of NumericUpDown)("nudPER").Value = 20
             Click("mnuRecall")
             Assert.Equal("52", Text("txtMSK"))
-            Assert.Equal(70D, Number("nudPER"))
+            Assert.Equal(70D, Nud("nudPER").Value)
 
             Click("mnuOptions")
             Ctl(Of NumericUpDown)("nudOption_1").Value = &H33
@@ -111,8 +94,8 @@ Public Class SetTests
             Click("btnSet")
             Ctl(Of NumericUpDown)("nudOption_1").Value = 1
             Click("mnuRecall")
-            Assert.Equal(51D, Number("nudOption_1"))
-            Assert.Equal(65D, Number("nudOption_0"))
+            Assert.Equal(51D, Nud("nudOption_1").Value)
+            Assert.Equal(65D, Nud("nudOption_0").Value)
 
             Click("mnuPN_SN")
             Ctl(Of TextBox)("txtSerialNumber").Text = "SN7777"
@@ -140,10 +123,10 @@ Public Class SetTests
         Using drive As New Drive("U", "3.0.05")
             Connect(drive)
             Click("lblFS_Units")
-            Assert.Equal(4.883D, Math.Round(Number("nudFS"), 3))
+            Assert.Equal(4.883D, Math.Round(Nud("nudFS").Value, 3))
             Assert.Equal("Volts", Text("lblFS_Units"))
             Click("lblFS_Units")
-            Assert.Equal(1000D, Number("nudFS"))
+            Assert.Equal(1000D, Nud("nudFS").Value)
             Assert.Equal("Cts", Text("lblFS_Units"))
             Assert.Equal(Drawing.Color.Black, Ctl(Of NumericUpDown)("nudFS").ForeColor)
         End Using

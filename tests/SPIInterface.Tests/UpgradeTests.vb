@@ -20,9 +20,6 @@ Public Class UpgradeTests
         Return file
     End Function
 
-    Private Shared Function Text(name As String) As String
-        Return Ctl(Of Control)(name).Text
-    End Function
 
     ''' <summary>Next through the wizard to the Upgrade button, picking file.</summary>
     Private Shared Sub ToUpgradeStep(file As String)
@@ -70,9 +67,7 @@ Public Class UpgradeTests
     <Fact>
     Public Sub ABlankBoardGoesStraightToTheWizard()
         Using drive As New Drive("U", "3.0.05", "blank")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             Assert.True(Ctl(Of GroupBox)("gbxUpgrade_Interface").Visible)
             ToUpgradeStep(UpgradeFile("3006", "U"c))
             Assert.Equal("", Text("txtPrevVer"))
@@ -87,9 +82,7 @@ Public Class UpgradeTests
     <Fact>
     Public Sub AFileForTheOtherFamilyIsRefused()
         Using drive As New Drive("U", "3.0.05")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             WhenDialog(Sub(f) Press(f, "Yes"))
             Click("mnuUpgrade")
             WhenFileDialog("ofdSPI", UpgradeFile("3006", "M"c))
@@ -102,9 +95,7 @@ Public Class UpgradeTests
     <Fact>
     Public Sub ABoardThatStopsAnsweringEndsInTheErrorMessage()
         Using drive As New Drive("U", "3.0.05", "stopafter=2")
-            Start(True)
-            PickPort(drive.Port)
-            Click("btnConnect")
+            Connect(drive)
             WhenDialog(Sub(f) Press(f, "Yes"))
             Click("mnuUpgrade")
             ToUpgradeStep(UpgradeFile("3006", "U"c))
