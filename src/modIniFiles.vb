@@ -375,10 +375,9 @@ Module iniSPI_Interface
     ''' read; File0 is the newest and lands in strFile_History(1).
     ''' </summary>
     Public Sub SPI_GetIniInfo(ByVal iType As Integer)
-        Dim ct, j, iPos As Integer
+        Dim ct As Integer
         Dim st As String
         Dim iStat As Integer
-        Dim mnuFItem As New ToolStripMenuItem
         Dim strTmp As String = ""
 
         On Error Resume Next
@@ -420,7 +419,7 @@ Module iniSPI_Interface
     ''' recreated with its sections.
     ''' </summary>
     Public Sub SPI_WriteIniInfo(ByVal iType As Integer)
-        Dim ct, j, iStat As Integer
+        Dim ct, iStat As Integer
         Dim st As String
 
         On Error Resume Next

@@ -160,6 +160,13 @@ Module App
         Click("btnConnect")
     End Sub
 
+    ''' <summary>A fresh start with a forced drive type (no drive), then Connect.</summary>
+    Friend Sub ConnectOffline(ParamArray args() As String)
+        Start(True, args)
+        PickPort()
+        Click("btnConnect")
+    End Sub
+
     ''' <summary>The program started again with its settings kept, then Connect.</summary>
     Friend Sub Reconnect(drive As Drive)
         Start(False)

@@ -16,9 +16,7 @@ Public Class LayoutTests
 
     <Fact>
     Public Sub SpeedControlPacketsPerView()
-        Start(True, "-U", "-v3.0.05", "-p")
-        PickPort()
-        Click("btnConnect")
+        ConnectOffline("-U", "-v3.0.05", "-p")
         Ctl(Of MaskedTextBox)("mskUserID").Text = "ABC"
         Ctl(Of TextBox)("txtVM").Text = "70000"
         Dim main = Packet(&H80)
@@ -51,9 +49,7 @@ Public Class LayoutTests
     <InlineData("-v3.0.05", 13, 4)>
     <InlineData("-v2.0.06", 5, 1)>
     Public Sub MotorInterfaceMainPacket(version As String, check As Integer, mrcAt As Integer)
-        Start(True, "-M", version)
-        PickPort()
-        Click("btnConnect")
+        ConnectOffline("-M", version)
         Ctl(Of NumericUpDown)("nudM_MRC").Value = 61
         Ctl(Of NumericUpDown)("nudS_MRC").Value = 99
         Ctl(Of ComboBox)("cboM_ClockType").SelectedIndex = 1
@@ -65,9 +61,7 @@ Public Class LayoutTests
 
     <Fact>
     Public Sub UnitsConvertCountsToTheSelectedRange()
-        Start(True, "-U", "-v3.0.05")
-        PickPort()
-        Click("btnConnect")
+        ConnectOffline("-U", "-v3.0.05")
         Dim units = Function()
                         Dim u = RunForm("sSetForUnits", 0, 0, 512L)
                         Return CSng(u.GetType().GetField("Value", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(u))

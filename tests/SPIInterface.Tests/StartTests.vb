@@ -53,9 +53,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub OfflineSpeedControlShowsItsDefaults()
-        Start(True, "-U", "-v3.0.05")
-        PickPort()
-        Click("btnConnect")
+        ConnectOffline("-U", "-v3.0.05")
         Assert.True(Ctl(Of GroupBox)("gbxSpeedControlInterface").Visible)
         Assert.False(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
         Assert.Contains("v3.0.05", Ctl(Of GroupBox)("gbxSpeedControlInterface").Text)
@@ -65,9 +63,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub OfflineMotorInterfaceShowsTheMotorView()
-        Start(True, "-M", "-v3.0.05")
-        PickPort()
-        Click("btnConnect")
+        ConnectOffline("-M", "-v3.0.05")
         Assert.True(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
         Assert.False(Ctl(Of GroupBox)("gbxSpeedControlInterface").Visible)
         Assert.Contains("Motor Interface (v3.0.05", Ctl(Of GroupBox)("gbxMotorInterface").Text)
