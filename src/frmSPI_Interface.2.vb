@@ -29,8 +29,6 @@ Partial Public Class frmSPI_Interface
         bDelayDone = True
         bDone = True
 
-        System.Windows.Forms.Application.DoEvents()
-
     End Sub
 
     Private Sub frmSPI_Interface_Load(ByVal sender As Object, ByVal eventSender As System.EventArgs) Handles MyBase.Load

@@ -69,6 +69,16 @@ Module App
     ''' (kept across starts unless fresh), the command line, and the main window shown.
     ''' </summary>
     Friend Sub Start(fresh As Boolean, ParamArray args() As String)
+        Reset(fresh, args)
+        Main.Show()
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' Module state as a new process has it, the settings folder and the command line, for a
+    ''' start on this thread.
+    ''' </summary>
+    Friend Sub Reset(fresh As Boolean, ParamArray args() As String)
         ' The last run's windows close, and no default instance made before the reset below
         ' survives it.
         For Each f In My_("Forms").GetType().GetFields(Any)
@@ -91,8 +101,6 @@ Module App
         End If
         Environment.SetEnvironmentVariable("APPDATA", AppData)
         My_("Application").GetType().GetProperty("InternalCommandLine", Any).SetValue(My_("Application"), New ReadOnlyCollection(Of String)(args))
-        Main.Show()
-        Pump()
     End Sub
 
     ''' <summary>The program's settings folder.</summary>

@@ -25,6 +25,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub FileExitEndsTheMessageLoop()
+        ' The program's own Main on a thread of its own; once its window is up, File > Exit.
+        Dim loopThread As New Threading.Thread(
+            Sub()
+                Reset(True)
+                Dim tmr As New Timer With {.Interval = 100}
+                AddHandler tmr.Tick, Sub()
+                                         Dim form = Application.OpenForms.OfType(Of SPI_Interface.frmSPI_Interface)().FirstOrDefault(Function(f) Not f.InvokeRequired)
+                                         If form Is Nothing OrElse Not form.Visible Then Return
+                                         tmr.Dispose()
+                                         Ctl(Of ToolStripItem)("mnuExit", form).PerformClick()
+                                     End Sub
+                tmr.Start()
+                Program.EntryPoint.Invoke(Nothing, Nothing)
+            End Sub) With {.IsBackground = True}
+        loopThread.SetApartmentState(Threading.ApartmentState.STA)
+        loopThread.Start()
+        Assert.True(loopThread.Join(15000), "File > Exit left the message loop running")
+        Assert.Contains("Left=", File.ReadAllText(Path.Combine(Settings, "SPI_Interface.INI")))
+    End Sub
+
+    <Fact>
     Public Sub AMalformedOrMissingSettingStartsWithItsDefault()
         Start(True)
         Click("btnExit")
