@@ -59,5 +59,7 @@ Friend Class Drive
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
+        ' Killed, socat leaves its link behind, pointing at a pseudo-terminal that others get later.
+        File.Delete(Port)
     End Sub
 End Class
