@@ -157,8 +157,6 @@ Partial Public Class frmSPI_Interface
         txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)
 
         Select Case iStep_Num
-            Case 0
-                btnPrevious.Enabled = False
             Case 2
                 btnPrevious.Enabled = True
                 ' Cancelling the file dialog exits here, so the caption block below is not run for
@@ -185,6 +183,7 @@ Partial Public Class frmSPI_Interface
             Case 4
                 txtUpgdMsg.ForeColor = Color.Blue
             Case Is < 1
+                btnPrevious.Enabled = False
                 btnPrevious.Visible = True
                 btnNext.Visible = True
                 Index.Focus()

@@ -675,6 +675,7 @@ Partial Public Class frmSPI_Interface
     Private Sub Start_Upgrade()
         Const SPACE As String = "     "
         If (bUPGRADE) Then
+            UncheckMenus()
             HidePanels()
             mnuUpgrade.Checked = True
             gbxUpgrade_Interface.Visible = True
@@ -682,6 +683,9 @@ Partial Public Class frmSPI_Interface
             txtPrevVer.Text = ""
             txtUpgdVer.Text = ""
             txtSer_Num.Text = ""
+            ' The PWM values saved per serial are read back from this file after the upgrade,
+            ' also on a blank board, which comes here without the Upgrade menu.
+            strSN_PWM_InfoFile = strStart_Dir & "\UPGD_PWM_Info.INI"
             bUpgrading = True
             btnFactory.Visible = False
             btnSet.Visible = False

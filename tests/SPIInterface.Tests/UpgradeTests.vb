@@ -40,6 +40,7 @@ Public Class UpgradeTests
             WhenDialog(Sub(f) Press(f, "Yes"))
             Click("mnuUpgrade")
             Assert.True(Ctl(Of GroupBox)("gbxUpgrade_Interface").Visible)
+            Assert.False(Ctl(Of GroupBox)("gbxSpeedControlInterface").Visible)
             ToUpgradeStep(UpgradeFile("3006", "U"c))
             Assert.Equal("3.0.06", Text("txtUpgdVer"))
             Assert.Equal("3.0.05", Text("txtPrevVer"))
@@ -75,20 +76,32 @@ Public Class UpgradeTests
             Click("btnUpgd_Cncl")
             Assert.False(Ctl(Of GroupBox)("gbxUpgrade_Interface").Visible)
             Assert.Equal(2, Var("iMDrive_Type"))
-            Assert.Contains("v3.0.06", Ctl(Of GroupBox)("gbxSpeedControlInterface").Text)
+            ' Nothing saved for its serial: the Motor Settings fields get the defaults for Set.
+            Assert.True(Ctl(Of GroupBox)("gbxPWM_Interface").Visible)
+            Assert.Contains("v3.0.06", Ctl(Of GroupBox)("gbxPWM_Interface").Text)
+            Assert.Equal({"102", "90", "170", "46"}, {Text("txtMSK"), Nud("nudPER").Value.ToString(), Text("txtSFRQ"), Text("txtCTL")})
         End Using
     End Sub
 
     <Fact>
-    Public Sub AFileForTheOtherFamilyIsRefused()
-        Using drive As New Drive("U", "3.0.05")
+    Public Sub AFileForTheOtherFamilyIsRefusedThenTheRightOneGoesThrough()
+        Using drive As New Drive("M", "3.0.05")
             Connect(drive)
             WhenDialog(Sub(f) Press(f, "Yes"))
             Click("mnuUpgrade")
-            WhenFileDialog("ofdSPI", UpgradeFile("3006", "M"c))
+            Assert.True(Ctl(Of GroupBox)("gbxUpgrade_Interface").Visible)
+            Assert.False(Ctl(Of GroupBox)("gbxMotorInterface").Visible)
+            WhenFileDialog("ofdSPI", UpgradeFile("3006", "U"c))
             Click("btnNext")
             Assert.Contains("Illegal Upgrade File!", Text("txtUpgdMsg"))
             Assert.False(Ctl(Of Button)("btnNext").Visible)
+            Click("btnPrevious")
+            Assert.True(Ctl(Of Button)("btnNext").Visible)
+            ToUpgradeStep(UpgradeFile("3007", "M"c))
+            Click("btnUpgd_Cncl")
+            Assert.Contains("Done", Text("txtUpgdMsg"))
+            Click("btnUpgd_Cncl")
+            Assert.Contains("Motor Interface (v3.0.07", Ctl(Of GroupBox)("gbxMotorInterface").Text)
         End Using
     End Sub
 
