@@ -1148,9 +1148,8 @@ Module StartUpModule
 		'change to current program version
 		strSPCVersion = "3.0.00"
 
-		' Mid from position 3 drops the first two characters: "3.0.00" becomes "0.00", so sVer and
-		' sRev are both 0 unless -v is given.
-		sVer = Val(Mid(strSPCVersion, 3))
+		' Val stops at the second point: "3.0.00" gives sVer 3 and sRev 30 unless -v is given.
+		sVer = Val(strSPCVersion)
 		sRev = sVer * 10
 
 		iCount = (My.Application.CommandLineArgs().Count)
@@ -1279,8 +1278,9 @@ Module StartUpModule
 		Dim i As Integer
 		Dim KeyName As String
 
-		' An empty list clears the section; Mono cannot pass a null string to a Declare.
-		KeyName = ""
+		' An empty list clears the section; Mono cannot pass a null string to a Declare, so Nothing
+		' goes as an empty list.
+		KeyName = IniString & ""
 		i = WritePrivateProfileSection(SectionName, KeyName, strIniFileName)
 
 		' Same convention as WriteIniString: -1 on success, 0 on failure.
@@ -1358,10 +1358,11 @@ Module StartUpModule
 				Loop
 
 				' The array gets BytesToRead + 1 elements. Read fills all but the last, which
-				' stays 0 and is copied into SPI_Input like the rest.
+				' stays 0 and is copied into SPI_Input like the rest; bytes arriving meanwhile
+				' are left for the next read.
 				ReDim strResp(.Comm.BytesToRead)
 
-				.Comm.Read(strResp, 0, .Comm.BytesToRead)
+				.Comm.Read(strResp, 0, UBound(strResp))
 
 				' The first four reply bytes are skipped: reply byte 4 lands in SPI_Input(1), byte
 				' n in SPI_Input(n - 3). SPI_Input must reach index UBound(strResp) - 3, because
@@ -1542,7 +1543,8 @@ Module StartUpModule
 
 		End If
 
-		frmSPI_Interface.cboFault.SelectedIndex = 0
+		' Bits 1 and 2 alone below version 3 add no line, and an empty list has no index 0.
+		If frmSPI_Interface.cboFault.Items.Count > 0 Then frmSPI_Interface.cboFault.SelectedIndex = 0
 
 
 	End Sub

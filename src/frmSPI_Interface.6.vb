@@ -591,17 +591,19 @@ Partial Public Class frmSPI_Interface
                                     nudM_WTemp.Visible = False
                                     lblM_WT_Units.Visible = False
                                 End If  'iWarnTemp < 128
+                                ' The drive fault follows the enable byte, or the warning
+                                ' temperature where there is none.
                                 If StartUpModule.sRev > 30.02 Then
                                     StartUpModule.iEnable = SPI_Input(16)
+                                    iCtlHighStartPos = 17
                                     ' Any nonzero enable byte counts as active high.
                                     If StartUpModule.iEnable Then    'Enable is High
                                         rbtnM_EN_High.Checked = True
-                                        iEndPos = 17
                                     Else
                                         rbtnM_EN_Low.Checked = True
                                     End If
                                 Else
-                                    iEndPos = 16
+                                    iCtlHighStartPos = 16
                                 End If      '(sRev > 30.02)
                             End If   '(bChangeValues)
                         Else

@@ -41,6 +41,18 @@ Public Class ConnectTests
             Assert.Equal(1, Ctl(Of ComboBox)("cboM_ClockType").SelectedIndex)
             Assert.Equal(3, Ctl(Of ComboBox)("cboM_ClockIOF").SelectedIndex)
             Assert.Equal("None", Ctl(Of ComboBox)("cboFault").Text)
+
+            ' A write with a bad checksum from elsewhere on the cable sets the drive's fault bit.
+            Using port As New IO.Ports.SerialPort(drive.Port) With {.ReadTimeout = 2000}
+                port.Open()
+                port.Write({&H10, 1, 4, &H80, 0, 0, 0, &H10, 4}, 0, 9)
+                For i = 1 To 9
+                    port.ReadByte()
+                Next
+            End Using
+            Click("mnuRecall")
+            Pump(1500)
+            Assert.Equal("SPI CkSum", Ctl(Of ComboBox)("cboFault").Text)
         End Using
     End Sub
 

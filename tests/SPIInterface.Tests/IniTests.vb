@@ -38,6 +38,8 @@ Public Class IniTests
         Assert.Equal(-1, Run("WriteIniSection", "LastOpened", Nothing))
         Assert.Equal("[LastOpened]" & vbCrLf & "[Setup]" & vbCrLf & "FileCt=2" & vbCrLf, File.ReadAllText(f))
         Assert.Equal("", Run("GetIniString", "LastOpened", "File0", ""))
+        Run("WriteIniSection", "LastOpened", "File0=c" & vbNullChar)
+        Assert.Equal("c", Run("GetIniString", "LastOpened", "File0", ""))
     End Sub
 
     <Fact>
