@@ -114,8 +114,7 @@ Public Class frmAbout
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Clipboard.Clear()
-            ' The clipboard gets the whole label text, prefix included, not just the path.
-            Clipboard.SetText(lblCurDir.Text)
+            Clipboard.SetText(strApp_Dir)
         End If
 
     End Sub
@@ -124,7 +123,7 @@ Public Class frmAbout
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Clipboard.Clear()
-            Clipboard.SetText(lblSettingsDir.Text)
+            Clipboard.SetText(strINI_FileName)
         End If
 
     End Sub
@@ -133,7 +132,7 @@ Public Class frmAbout
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Clipboard.Clear()
-            Clipboard.SetText(lblDataDir.Text)
+            Clipboard.SetText(strStart_Dir)
         End If
 
     End Sub

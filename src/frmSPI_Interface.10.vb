@@ -286,7 +286,7 @@ Partial Public Class frmSPI_Interface
         lDBd(iADC_Src) = lSetM3K_ADValue(Index, iUnits(iADC_Src, Index)) 'Convert Percent to counts
         If lDBd(iADC_Src) <= &HFF Then bDBD_OK = True
         If bInitializing Then Exit Sub
-        Set_Changed(1024UL, True)
+        Set_Changed(1024UL, bDBD_OK)
     End Sub
 
     Private Sub nudInpFilter_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudInpFilter.ValueChanged
@@ -298,7 +298,7 @@ Partial Public Class frmSPI_Interface
         lAVG(iADC_Src) = Convert.ToInt64(nudInpFilter.Value)
         If lAVG(iADC_Src) <= 1000 Then bAVGOK = True
         If bInitializing Then Exit Sub
-        Set_Changed(536870912UL, True)
+        Set_Changed(536870912UL, bAVGOK)
     End Sub
     Friend Sub VM_CHanged()
         Dim i As Long

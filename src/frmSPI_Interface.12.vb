@@ -61,7 +61,7 @@ Partial Public Class frmSPI_Interface
                     txtUpgdMsg.SelectedText = "Upgrade... Done." & vbCrLf & vbCrLf
                     txtUpgdMsg.SelectionColor = Color.Blue
                     txtUpgdMsg.SelectedText = "Cycle Power!" & vbCrLf & vbCrLf
-                    txtUpgdMsg.ForeColor = Color.Black
+                    txtUpgdMsg.SelectionColor = Color.Black
                     txtUpgdMsg.SelectedText = "Press DONE"
                 End If
             End If
@@ -284,7 +284,7 @@ Partial Public Class frmSPI_Interface
                 bSend_Line(strNewLine)
                 txtUpgdMsg.Text = "Aborted"
 
-            Else
+            ElseIf bUPGRADE_Drive Then
 
                 bUpgrading = False
 
@@ -515,7 +515,8 @@ Partial Public Class frmSPI_Interface
             lA2D_Cnt = 1
             iRetries = 3
             ' Collects 50 valid center samples (the count starts at 1 and exits above 50). The
-            ' loop gives up on the fourth reading with the high bit set.
+            ' loop gives up on the fourth reading with the high bit set, on a failed read or on
+            ' Abort.
             Do Until False
                 'done yet?
                 If Timer2.Enabled Then
@@ -544,7 +545,7 @@ Partial Public Class frmSPI_Interface
                         End If
                     End If
                 End If
-                If lA2D_Cnt > 50 Then Exit Do
+                If lA2D_Cnt > 50 Or iRtns <> 0 Or bAbort Then Exit Do
             Loop
 
             If lA2D_Cnt > 1 And bAbort = False Then
@@ -685,8 +686,8 @@ Partial Public Class frmSPI_Interface
         End If
         ' The Set button is highlighted only while the box differs from the stored bNoSave.
         If chkNoSave.Checked <> bNoSave Then
-            ' Replaces ulChanged rather than adding to it; the mask depends on the drive type.
-            ulChanged = ulTmp
+            ' Adds to ulChanged; the mask depends on the drive type.
+            ulChanged = ulChanged Or ulTmp
             Call Set_SET_Button(1)
         Else
             Call Set_SET_Button(0)

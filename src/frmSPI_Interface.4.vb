@@ -276,7 +276,7 @@ Partial Public Class frmSPI_Interface
                             If rbtnA1_0_5.Checked Then
                                 Byte_Val = 0
                             Else
-                                Byte_Val += 4
+                                Byte_Val = 4
                                 If rbtnA1_4_20.Checked Then
                                     Byte_Val += 8
                                 End If
@@ -292,14 +292,20 @@ Partial Public Class frmSPI_Interface
                             Case 1
                                 If Len(mskUserID.Text) Then
                                     Byte_Val = Asc(Mid(mskUserID.Text, 1, 1))
+                                Else
+                                    Byte_Val = &H20
                                 End If
                             Case 2
                                 If Len(mskUserID.Text) > 1 Then
                                     Byte_Val = Asc(Mid(mskUserID.Text, 2, 1))
+                                Else
+                                    Byte_Val = &H20
                                 End If
                             Case 3
                                 If Len(mskUserID.Text) > 2 Then
                                     Byte_Val = Asc(Mid(mskUserID.Text, 3, 1))
+                                Else
+                                    Byte_Val = &H20
                                 End If
                             Case 4
                                 ' Element 0 of lFS, lCtr and lAVG is sent low byte first. Elements

@@ -79,6 +79,8 @@ Partial Public Class frmSPI_Interface
                     ' fields are sent. 40 stops at case 36 for "S", 47 stops at case 43 for "U"
                     ' before revision 30.04, and 54 runs through the terminator at case 50. Passes
                     ' must run in order, because lTmp is set in one case and used in the next.
+                    ' The part number page always runs to its terminator at byte 52.
+                    If mnuPN_SN.Checked Then iDelay = 4 + 32 + 16
                     For i = n To iDelay
                         ' Only the first checked menu in this chain fills the buffer: main, then
                         ' part number, then motor, then options.
@@ -416,7 +418,7 @@ Partial Public Class frmSPI_Interface
                         SPI_Input(6) = lTmp
                         SPI_Input(7) = 0
                     ElseIf gbxPN_SN_Interface.Visible = True Then
-                        If txtPartNumber.Enabled Then
+                        If txtPartNumber.ReadOnly Then
                             strPartNumber = "MDM123456"
                             txtPartNumber.Text = strPartNumber
                         End If
@@ -429,7 +431,7 @@ Partial Public Class frmSPI_Interface
                         For x = 1 To txtPartNumber.TextLength
                             SPI_Input(x + y + 3) = Asc(Mid(txtPartNumber.Text, x, 1))
                         Next x
-                        If txtSerialNumber.Enabled Then
+                        If txtSerialNumber.ReadOnly Then
                             strSerialNumber = "Serial Number"
                             txtSerialNumber.Text = strSerialNumber
                         End If
@@ -469,7 +471,7 @@ Partial Public Class frmSPI_Interface
                         ' And binds before Or, so this reads as (sVer < 3.1 And SPI_Input(3) >= 2)
                         ' Or sVer > 3.0.
                         If sVer < 3.1 And SPI_Input(3) >= 2 Or sVer > 3.0 Then
-                            SPI_Input(13 + y) = CInt(rbtnM_EN_High.Checked) 'EN_High
+                            SPI_Input(13 + y) = If(rbtnM_EN_High.Checked, 1, 0) 'EN_High
                             ' y moves up so the dummy option byte lands after the enable byte.
                             y = y + 1
                         End If

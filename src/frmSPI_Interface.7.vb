@@ -288,7 +288,7 @@ Partial Public Class frmSPI_Interface
                 ' out at 1022, and deadband at 255.
                 sDigFS_Max = 1023
                 sFS_CTR_Max = 1022
-                If (rbtnA1_A2.Checked) Then
+                If (rbtnA1_A2.Checked And rbtnA1.Checked) Then
                     If (rbtnA1_4_20.Checked) Then
                         sFS_CTR_Min = 206
                         sDig_Min = 205
@@ -313,7 +313,7 @@ Partial Public Class frmSPI_Interface
                 ' One count in volts on the 0-5 V scale: 5/1024 = 0.0048828125. The other limits
                 ' are multiples of this step.
                 sFS_CTR_Min = 0.0048828125
-                sDigFS_Max = sFS_CTR_Min * 1024
+                sDigFS_Max = sFS_CTR_Min * 1023
                 sFS_CTR_Max = sFS_CTR_Min * 1022
                 sDig_Min = 0
                 sDB_Max = sFS_CTR_Min * 255
@@ -337,7 +337,7 @@ Partial Public Class frmSPI_Interface
                 ' For 4-20 mA, one count is 20/1024 mA. The lower limits are 205 and 206 counts,
                 ' about 4.00 and 4.02 mA.
                 sFS_CTR_Min = 0.01953125
-                sDigFS_Max = sFS_CTR_Min * 1024
+                sDigFS_Max = sFS_CTR_Min * 1023
                 sFS_CTR_Max = sFS_CTR_Min * 1022
                 sDB_Max = sFS_CTR_Min * 255
                 sDig_Min = sFS_CTR_Min * 205
@@ -349,7 +349,7 @@ Partial Public Class frmSPI_Interface
                 sCurValue = sCurValue / 1024 * 20
             Case 16
                 sFS_CTR_Min = 0.01953125
-                sDigFS_Max = sFS_CTR_Min * 1024
+                sDigFS_Max = sFS_CTR_Min * 1023
                 sFS_CTR_Max = sFS_CTR_Min * 1022
                 sDB_Max = sFS_CTR_Min * 255
                 sDig_Min = 0
@@ -419,7 +419,7 @@ Partial Public Class frmSPI_Interface
             Case 0
                 TTP.SetToolTip(nudFS, sSrc & "Fullscale: " & Format(sFS_CTR_Min, sMsg) & " to " & Format(sDigFS_Max, sMsg) & " " & sName)
             Case 1
-                TTP.SetToolTip(nudC, sSrc & "Center: " & Format(sDig_Min, sMsg) & " to " & Format(sDigFS_Max, sMsg) & " " & sName)
+                TTP.SetToolTip(nudC, sSrc & "Center: " & Format(sDig_Min, sMsg) & " to " & Format(sFS_CTR_Max, sMsg) & " " & sName)
             Case 2
                 TTP.SetToolTip(nudDB, sSrc & "Deadband: 0 to " & Format(sDB_Max, sMsg) & " " & sName)
         End Select

@@ -329,7 +329,7 @@ Partial Public Class frmSPI_Interface
                 If sVer >= 3.0 Then
                     txtA.Text = 1000000
                     txtD.Text = 1000000
-                    txtVM.Text = 768000
+                    txtVM.Text = 25000
                     txtVI.Text = 1000
                 Else
                     txtA.Text = 2000
@@ -464,7 +464,7 @@ Partial Public Class frmSPI_Interface
                     txtMSK.Text = "170"
                     nudPER.Value = 95
                     txtSFRQ.Text = "10"
-                    txtCTL.Text = "34"
+                    txtCTL.Text = "32"
                 End If
             ElseIf mnuPN_SN.Checked = True Then
                 txtPartNumber.Text = strPartNumber

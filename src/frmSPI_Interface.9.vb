@@ -232,6 +232,7 @@ Partial Public Class frmSPI_Interface
                                     ulChanged = ulChanged Or &H2000UL
                                 Else : ulChanged = ulChanged And &HFFFFFFFFFFFFDFFFUL
                                 End If
+                                ulFault = ulFault And &HFFFFFFFFFFFFDFFFUL
                             Case &H10000UL
                                 ' SelectedIndex is compared with the stored code, so the order of
                                 ' the combo items must match the drive's code values.

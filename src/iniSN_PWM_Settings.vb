@@ -71,6 +71,7 @@ Module iniSN_PWM_Settings
     J = WriteIniString(strFname, "PWMCTL", Right$("00" & Hex(iTmpCTL), 2))
     J = WriteIniString(strFname, "DrvType", strDrvType)
 
+    ChDir(strDir)
     On Error GoTo 0
   End Sub
 

@@ -75,7 +75,7 @@ Module iniSpeedControl
                     Case eDrive.MDO, eDrive.MDO2
                         iHalfFull = GetIniInt(sSect, "HALF/FULL", "1")
                     Case eDrive.MDM
-                        iSel = GetIniInt(sSect, "MSEL", Format(iMSEL, ""))
+                        iMSEL = GetIniInt(sSect, "MSEL", Format(iMSEL, ""))
                     Case Else
                 End Select
 
@@ -84,7 +84,8 @@ Module iniSpeedControl
                     ' Skipped after a mismatch prompt answered No, since iStat is then non-zero.
                     Select Case iType
                         Case eDrive.MDO, eDrive.MDO2
-                            If iStep = 0 Then
+                            ' HALF/FULL holds 1 for half step, as the drive reports it.
+                            If iHalfFull = 1 Then
                                 .rbtnHalfStp.Checked = True
                             Else
                                 .rbtnFullStp.Checked = True
@@ -236,6 +237,7 @@ Module iniSpeedControl
                 iStat = WriteIniString(sSect, "Center", .nudC.Value.ToString)
                 iStat = WriteIniString(sSect, "DB", .nudDB.Value.ToString)
                 iStat = WriteIniString(sSect, "DrvType", iDrvType.ToString)
+                iStat = WriteIniString(sSect, "InpMode", iINP_Mode.ToString)
 
                 Select Case iDrvType
                     Case eDrive.MDO, eDrive.MDO2
@@ -281,6 +283,8 @@ Module iniSpeedControl
             End If
         End With
 
+        ChDir(sDir)
+
     End Sub
 
 End Module
@@ -299,7 +303,7 @@ Module iniSPI_Interface
 
         strIniFileName = strINI_FileName
 
-        strINIVersion = GetIniString("VELLENO_SPI_Interface", "Ver", "1.0")
+        strINIVersion = GetIniString("SPI_Interface", "Ver", "1.0")
 
         'Setup Startup Position
         Dim sSect As String = "Setup"

@@ -69,7 +69,7 @@ Public Class FileTests
             Connect(drive)
             Click("btnFactory")
             Assert.Equal(1023D, Nud("nudFS").Value)
-            Assert.Equal("768000", Text("txtVM"))
+            Assert.Equal("25000", Text("txtVM"))
 
             File.WriteAllText(Path.Combine(Settings, "factory.osc"), "[Setup]" & vbCrLf & "Ver=3.0.05" & vbCrLf & "VM=52000" & vbCrLf &
                               "FullScale=900" & vbCrLf & "Center=100" & vbCrLf & "DB=7" & vbCrLf & "ADC_FILTER=3" & vbCrLf)

@@ -43,6 +43,13 @@ Public Class LayoutTests
         Assert.Equal(54, pnsn.Length - 1)
         Assert.Equal({AscW("S"), AscW("1"), &HFF}, pnsn.Skip(33).Take(3))
         AssertChecksum(pnsn, 49)
+
+        ' Before version 3 the input range is one byte of its own.
+        ConnectOffline("-S", "-v2.0.06")
+        Ctl(Of RadioButton)("rbtnA1_4_20").Checked = True
+        Dim older = Packet(&H80)
+        Assert.Equal(12, older(19))
+        AssertChecksum(older, 20)
     End Sub
 
     <Theory>
@@ -73,5 +80,12 @@ Public Class LayoutTests
         Click("lblFS_Units")
         Click("lblFS_Units")
         Assert.Equal(5.0F, units())
+
+        ' The limits in counts follow the selected input's own 4-20 mA setting.
+        Ctl(Of RadioButton)("rbtnA1_4_20").Checked = True
+        Ctl(Of RadioButton)("rbtnA2").Checked = True
+        Ctl(Of RadioButton)("rbtnA2_0_5").Checked = True
+        If Text("lblFS_Units") <> "Cts" Then Click("lblFS_Units")
+        Assert.Contains("Fullscale: 1 to 1023 Cts", Ctl(Of ToolTip)("TTP").GetToolTip(Nud("nudFS")))
     End Sub
 End Class

@@ -144,6 +144,9 @@ Public Class SetTests
             Pump()
             Assert.Equal(Drawing.Color.Blue, Ctl(Of TextBox)("txtVM").ForeColor)
             Assert.True(Ctl(Of Button)("btnSet").Enabled)
+            Nud("nudDB").Value = 300
+            Pump()
+            Assert.Equal(Drawing.Color.Red, Nud("nudDB").ForeColor)
         End Using
     End Sub
 

@@ -65,12 +65,16 @@ Public Class StartTests
                        name = Ctl(Of Label)("lblName", f).Text
                        version = Ctl(Of Label)("lblVersion", f).Text
                        picture = Ctl(Of PictureBox)("PictureBox9", f).Image
+                       Dim label = Ctl(Of Label)("lblDataDir", f)
+                       label.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(label, {New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)})
                        Click("cmdClose", f)
                    End Sub)
         Click("mnuAbout")
         Assert.Equal("SPI Interface", name)
         Assert.Contains(GetType(SPI_Interface.frmSPI_Interface).Assembly.GetName().Version.ToString(), version)
         Assert.Equal(New Drawing.Size(128, 128), picture.Size)
+        ' A right click on a location copies the path alone.
+        Assert.Equal(Var("strStart_Dir"), Clipboard.GetText())
     End Sub
 
     <Fact>
@@ -81,6 +85,10 @@ Public Class StartTests
         Assert.Contains("v3.0.05", Ctl(Of GroupBox)("gbxSpeedControlInterface").Text)
         Assert.Equal(25D, Ctl(Of NumericUpDown)("nudS_MRC").Value)
         Assert.Equal(5D, Ctl(Of NumericUpDown)("nudS_MHC").Value)
+
+        ConnectOffline("-S", "-v3.0.05", "-p")
+        Click("mnuPN_SN")
+        Assert.Contains("Serial Number", Text("txtSerialNumber"))
     End Sub
 
     <Fact>
