@@ -831,8 +831,8 @@ Partial Public Class frmSPI_Interface
                             End If    'mnuMotor.Checked
                         End If    'mnuMain.Checked
                         ' Which byte holds the drive fault depends on the branch above:
-                        ' iCtlHighStartPos was set there for the PWM, options, part/serial number,
-                        ' defaults or drive settings view.
+                        ' iCtlHighStartPos was set there for the main, PWM, options, part/serial
+                        ' number, defaults or drive settings view.
                         StartUpModule.iDrvFault = SPI_Input(iCtlHighStartPos)
                         StartUpModule.ShowFault(StartUpModule.iDrvFault)
                         cboFault.Visible = True
