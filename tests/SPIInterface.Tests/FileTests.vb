@@ -80,6 +80,12 @@ Public Class FileTests
             Assert.Equal(7D, Nud("nudDB").Value)
             Assert.Equal(3D, Nud("nudInpFilter").Value)
         End Using
+
+        ' The motor settings defaults of a motor interface of another type.
+        ConnectOffline("-H", "-v3.0.05", "-p")
+        Click("mnuMotor")
+        Click("btnFactory")
+        Assert.Equal("32", Text("txtCTL"))
     End Sub
 
     <Fact>
