@@ -14,7 +14,7 @@ Module iniSpeedControl
     ''' as it was.
     ''' </summary>
     Friend Sub SPC_GetSetupInfo()
-        Dim iStat, iDt, iStep, iSel, iCt, iType As Integer
+        Dim iStat, iDt, iCt, iType As Integer
         Dim sSect As String
 
         On Error Resume Next
