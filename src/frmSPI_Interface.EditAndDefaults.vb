@@ -81,16 +81,16 @@ Partial Public Class frmSPI_Interface
         ' A unit of 1 toggles to the top unit of the current range, 2^(i+1), and any other unit
         ' toggles back to 1. For example, A2 set to 0-10 gives i = 1, so a unit of 1 becomes 4 and
         ' a unit of 4 becomes 1.
-        If iFROM = 1 Then
+        If iFROM = COUNTS Then
             Select Case i 'A1/A2 uses ranges that start at 0 to 5
-                Case 0 : iTO = 2
-                Case 1 : iTO = 4
-                Case 2 : iTO = 8
-                Case 3 : iTO = 16
-                Case 4 : iTO = 32
+                Case 0 : iTO = V_0_5
+                Case 1 : iTO = V_0_10
+                Case 2 : iTO = MA_4_20
+                Case 3 : iTO = MA_0_20
+                Case 4 : iTO = PWM_PERCENT
             End Select
         Else
-            iTO = 1
+            iTO = COUNTS
         End If
         bConvert_Units(iUnitChg_IDX, iUnits(iMode, iUnitChg_IDX), iTO)
     End Sub

@@ -42,19 +42,19 @@ Partial Public Class frmSPI_Interface
         ' Bit 1 is tested first, so counts win when it is set together with a percent bit. Example
         ' with fADInp = 10: 10 counts with bit 1; 2048 with bit 2; 1024 with bit 4 alone; 102 with
         ' bit 32; 512 with none of these.
-        If (iUnits And 1) Then ' Counts
+        If (iUnits And COUNTS) Then
             ' CLng rounds to the nearest whole number before any integer division below, so the
             ' division only ever truncates a whole number.
             lSetM3K_ADValue = CLng(fADInp) 'CLng takes care of rounding
-        ElseIf (iUnits And 6) Then 'Percent
-            If (iUnits And 2) Then ' 20%  is full scale
+        ElseIf (iUnits And (V_0_5 Or V_0_10)) Then
+            If (iUnits And V_0_5) Then
                 lSetM3K_ADValue = CLng(fADInp * 1024) \ 5
             Else
                 lSetM3K_ADValue = CLng(fADInp * 1024) \ 10
             End If
-        ElseIf (iUnits And 32) Then  '.1 mV
+        ElseIf (iUnits And PWM_PERCENT) Then
             lSetM3K_ADValue = CLng(fADInp * 1024) \ 100
-        Else                                       '.1 micro Amp
+        Else
             lSetM3K_ADValue = CLng(fADInp / 20 * 1024)
         End If
 

@@ -202,7 +202,7 @@ Partial Public Class frmSPI_Interface
             For k = 0 To UBound(iUnits, 2)
 
                 ' Every unit index is set back to 1.
-                iUnits(j, k) = 1
+                iUnits(j, k) = COUNTS
 
             Next
         Next

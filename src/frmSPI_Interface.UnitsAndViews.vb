@@ -47,16 +47,16 @@ Partial Public Class frmSPI_Interface
     Private Function sSetForUnits(ByVal Src As Integer, ByVal Index As Integer, ByVal lValue As Long) As UNITS
         Dim ad As New UNITS
 
-        If iUnits(Src, Index) = 1 Then
+        If iUnits(Src, Index) = COUNTS Then
             ad.Value = lValue
             ad.Incr = 1
-        ElseIf iUnits(Src, Index) = 2 Then
+        ElseIf iUnits(Src, Index) = V_0_5 Then
             ad.Value = (lValue * 5) / 1024
             ad.Incr = 0.001
-        ElseIf iUnits(Src, Index) = 4 Then
+        ElseIf iUnits(Src, Index) = V_0_10 Then
             ad.Value = (lValue * 10) / 1024
             ad.Incr = 0.001
-        ElseIf iUnits(Src, Index) = 32 Then
+        ElseIf iUnits(Src, Index) = PWM_PERCENT Then
             ad.Value = (lValue * 100) / 1024
             ad.Incr = 0.001
         Else
@@ -232,15 +232,15 @@ Partial Public Class frmSPI_Interface
             Case 2
                 sTmp = CType(nudDB.Value, Single)
         End Select
-        If (iUnits And 1) Then
+        If (iUnits And COUNTS) Then
             sOutput = sTmp
-        ElseIf (iUnits And 6) Then
-            If (iUnits And 2) Then
+        ElseIf (iUnits And (V_0_5 Or V_0_10)) Then
+            If (iUnits And V_0_5) Then
                 sOutput = CType((sTmp * 1024), Long) / 5
             Else
                 sOutput = CType((sTmp * 1024), Long) / 10
             End If
-        ElseIf (iUnits And 32) Then
+        ElseIf (iUnits And PWM_PERCENT) Then
             sOutput = CType((sTmp * 1024), Long) / 100
         Else
             sOutput = sTmp / 20 * 1024
@@ -283,7 +283,7 @@ Partial Public Class frmSPI_Interface
             sCurValue = sSetADValue(Index, iFromUnits)
         End If
         Select Case iToUnits
-            Case 1
+            Case COUNTS
                 ' In counts, fullscale runs from 1 (206 for a 4-20 mA input) to 1023, center tops
                 ' out at 1022, and deadband at 255.
                 sDigFS_Max = 1023
@@ -309,7 +309,7 @@ Partial Public Class frmSPI_Interface
                 sName = "Cts"
                 sIncr = 1
                 iDec = 0
-            Case 2
+            Case V_0_5
                 ' One count in volts on the 0-5 V scale: 5/1024 = 0.0048828125. The other limits
                 ' are multiples of this step.
                 sFS_CTR_Min = 0.0048828125
@@ -322,7 +322,7 @@ Partial Public Class frmSPI_Interface
                 iDec = 3
                 sCurValue = sCurValue / 1024 * 5
 
-            Case 4
+            Case V_0_10
                 sFS_CTR_Min = 0.009765625
                 sDigFS_Max = sFS_CTR_Min * 1023
                 sFS_CTR_Max = sFS_CTR_Min * 1022
@@ -333,7 +333,7 @@ Partial Public Class frmSPI_Interface
                 iDec = 3
                 sCurValue = sCurValue / 1024 * 10
 
-            Case 8
+            Case MA_4_20
                 ' For 4-20 mA, one count is 20/1024 mA. The lower limits are 205 and 206 counts,
                 ' about 4.00 and 4.02 mA.
                 sFS_CTR_Min = 0.01953125
@@ -347,7 +347,7 @@ Partial Public Class frmSPI_Interface
                 sIncr = 0.01
                 iDec = 2
                 sCurValue = sCurValue / 1024 * 20
-            Case 16
+            Case MA_0_20
                 sFS_CTR_Min = 0.01953125
                 sDigFS_Max = sFS_CTR_Min * 1023
                 sFS_CTR_Max = sFS_CTR_Min * 1022
@@ -358,7 +358,7 @@ Partial Public Class frmSPI_Interface
                 iDec = 2
                 sCurValue = sCurValue / 1024 * 20
 
-            Case 32
+            Case PWM_PERCENT
                 sFS_CTR_Min = 0.09765625
                 sFS_CTR_Max = sFS_CTR_Min * 1022
                 sDigFS_Max = sFS_CTR_Min * 1023
