@@ -6,8 +6,8 @@ Partial Public Class frmSPI_Interface
     Private Function iGetSettings(ByVal bDisplay As Boolean, ByVal iCommand As Integer) As Integer
         Dim Result As DialogResult
         Dim cs, Addr As Integer
-        Dim bS As Boolean
-        Dim myChar As Char
+        Dim bSpeedControl As Boolean
+        Dim chDrvType As Char
         Dim iRetVal As Integer
         If iCommand = 0 Then
             Addr = &H40
@@ -26,16 +26,16 @@ Partial Public Class frmSPI_Interface
         Else
             Call SPI_Send_Recv(Addr, cs)
         End If
-        myChar = Chr(SPI_Input(1))
-        Select Case myChar
+        chDrvType = Chr(SPI_Input(1))
+        Select Case chDrvType
             Case "U", "u", "S"              'Speed control and PWM devices
-                bS = True
+                bSpeedControl = True
             Case "s"
-                bS = True
+                bSpeedControl = True
             Case Else
-                bS = False
+                bSpeedControl = False
         End Select
-        If bS Then
+        If bSpeedControl Then
             iRetVal = 0
             ' Zero means no drive was seen before; answering No returns 6 before any drive state
             ' is changed.
@@ -118,7 +118,7 @@ Partial Public Class frmSPI_Interface
                 End If
             End If
             iRetVal = 0
-        ElseIf myChar = "M" Or myChar = "H" Or myChar = "L" Or myChar = "l" Or myChar = "h" Or myChar = "F" Then    'Motor & Lim feedback devices & Hub
+        ElseIf chDrvType = "M" Or chDrvType = "H" Or chDrvType = "L" Or chDrvType = "l" Or chDrvType = "h" Or chDrvType = "F" Then    'Motor & Lim feedback devices & Hub
             iRetVal = 0
             If iMDrive_Type > 0 And iMDrive_Type <> 1 Then
                 Result = MDMsgBox("Drive Type Changed." + ControlChars.CrLf + "Continue with New Drive?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton1, "Drive Type Changed")
@@ -163,7 +163,7 @@ Partial Public Class frmSPI_Interface
                     End If
                 End If
             End If
-        ElseIf myChar = "$" Then                'Initial, not programmed device
+        ElseIf chDrvType = "$" Then                'Initial, not programmed device
             iRetVal = 9
         ElseIf SPI_Input(0) = SPI_Output(0) Then
             iRetVal = 8

@@ -61,16 +61,16 @@ Partial Public Class frmSPI_Interface
             cboUSB.Items.Clear()
             Dim i As Short = 0
 
-            Dim foo As String
+            Dim strPortName As String
 
             ' PS is filled from index 1 in the order GetPortNames returns, and PS(0) stays unused.
-            For Each foo In System.IO.Ports.SerialPort.GetPortNames()
+            For Each strPortName In System.IO.Ports.SerialPort.GetPortNames()
                 i = i + 1
                 ReDim Preserve PS(i)
                 PS(i) = New PORT
-                PS(i).Name = foo
-                cboUSB.Items.Add(foo)
-            Next foo
+                PS(i).Name = strPortName
+                cboUSB.Items.Add(strPortName)
+            Next strPortName
 
             cboUSB.Sorted = True
 
@@ -104,26 +104,26 @@ Partial Public Class frmSPI_Interface
 
             z = 0
 
-            If 10 < iFile_History_Ct Then
+            If MAX_FILEHISTORY_CT < iFile_History_Ct Then
 
-                z = iFile_History_Ct - 10
+                z = iFile_History_Ct - MAX_FILEHISTORY_CT
             End If
             ' Item 6 of the File menu heads the history list, and history items sit at indexes 7
             ' to 16.
-            iDrop(6).Enabled = True
-            iDrop(6).Visible = True
+            iDrop(FILE_MNU_SEP).Enabled = True
+            iDrop(FILE_MNU_SEP).Visible = True
 
             ' Only the newest 10 entries are shown: z skips the older ones, so with 13 entries z =
             ' 3 and the items show entries 4 to 13.
             For y = 1 To iFile_History_Ct
 
-                If y <= 10 Then
+                If y <= MAX_FILEHISTORY_CT Then
 
                     ' iMnuFileCt counts the menu items already built, so items are reused on later
                     ' calls and a new one is added only the first time a slot is needed.
-                    If iMnuFileCt < 6 + y Then
+                    If iMnuFileCt < FILE_MNU_SEP + y Then
 
-                        iMnuFileCt = 6 + y
+                        iMnuFileCt = FILE_MNU_SEP + y
 
                         mnu = New System.Windows.Forms.ToolStripMenuItem
                         mnu.Text = strFile_History(y + z)
@@ -132,25 +132,25 @@ Partial Public Class frmSPI_Interface
 
                         iDrop.Add(mnu)
                     Else
-                        iDrop(6 + y).Text = strFile_History(y + z)
-                        iDrop(6 + y).Name = y.ToString
+                        iDrop(FILE_MNU_SEP + y).Text = strFile_History(y + z)
+                        iDrop(FILE_MNU_SEP + y).Name = y.ToString
                     End If
 
                     ' Files that no longer exist stay listed but are disabled.
                     If System.IO.File.Exists(strFile_History(y + z)) Then
 
-                        iDrop(6 + y).Enabled = True
+                        iDrop(FILE_MNU_SEP + y).Enabled = True
                     Else
-                        iDrop(6 + y).Enabled = False
+                        iDrop(FILE_MNU_SEP + y).Enabled = False
                     End If
 
-                    iDrop(6 + y).Visible = True
+                    iDrop(FILE_MNU_SEP + y).Visible = True
                 End If
 
             Next y
         Else
-            iDrop(6).Enabled = False
-            iDrop(6).Visible = False
+            iDrop(FILE_MNU_SEP).Enabled = False
+            iDrop(FILE_MNU_SEP).Visible = False
         End If
         iDrop = Nothing
 
