@@ -1242,13 +1242,9 @@ Module StartUpModule
 	End Function
 
 	Friend Function GetIniLng(ByVal SectionName As String, ByVal KeyName As String, ByVal lDefault As Long) As Long
-		Dim bufKey(100) As Byte
-		Dim Temp As Long
 		' The default is passed as an Integer to the API, so lDefault and stored values must fit
 		' in Int32 despite the Long signature.
-		Temp = GetPrivateProfileInt(SectionName, KeyName, lDefault, strIniFileName)
-
-		GetIniLng = Temp
+		GetIniLng = GetPrivateProfileInt(SectionName, KeyName, lDefault, strIniFileName)
 	End Function
 
 	Friend Function GetIniString(ByVal SectionName As String, ByVal KeyName As String, ByVal strDefault As String) As String
@@ -1392,9 +1388,7 @@ Module StartUpModule
 	''' adding its own line.
 	''' </summary>
 	Friend Sub ShowFault(ByVal iFault As Integer)
-		Dim icnt As Integer
 		Dim strFault As String
-		Dim strOver As String
 		Dim strPlus As String
 		Dim strComma As String
 		Dim iValue As Integer

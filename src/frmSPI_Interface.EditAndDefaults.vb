@@ -26,8 +26,7 @@ Partial Public Class frmSPI_Interface
         'All units have to changed, current + all the other modes
         'if current mode is A1 then check all modes
         Dim i As Integer, iUnit_IDX As Integer, iUnitChg_IDX, iMode As Integer
-        Dim iFROM As Integer, iTO As Integer, iValue As Integer
-        Dim bMode As Boolean
+        Dim iFROM As Integer, iTO As Integer
         Select Case sender.name
             Case "lblFS_Units"
                 iUnit_IDX = 0

@@ -117,7 +117,6 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub txtCTL_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCTL.TextChanged
-        Dim iVal As Integer
         Dim FreqNotOK As Boolean = False
         Dim bTestOK As Boolean = False
         Dim ulChgd As ULong
@@ -548,9 +547,7 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
-        Dim ChgCntr As Integer
         Dim ByteOut As Integer
-        Dim bByte As Boolean
         Dim iVal As Integer
 
         ' Nothing is sent unless some bit is marked, except while initializing.

@@ -93,8 +93,6 @@ Partial Public Class frmSPI_Interface
     ''' </summary>
     Private Sub Comm_Fault(ByVal iMsg As Integer)
         Dim sMsg, sInfo As String
-        Dim iColor As Color
-        Dim iStatus As Integer
         Dim sSpace As String
         sMsg = ""
         sInfo = ""

@@ -380,8 +380,6 @@ Module iniSPI_Interface
     ''' </summary>
     Public Sub SPI_GetIniInfo(ByVal iType As Integer)
         Dim ct As Integer
-        Dim st As String
-        Dim iStat As Integer
         Dim strTmp As String = ""
 
         On Error Resume Next
@@ -424,7 +422,6 @@ Module iniSPI_Interface
     ''' </summary>
     Public Sub SPI_WriteIniInfo(ByVal iType As Integer)
         Dim ct, iStat As Integer
-        Dim st As String
 
         On Error Resume Next
 
