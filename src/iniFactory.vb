@@ -21,8 +21,8 @@ Module iniFactory
         strINIVersion = GetIniString(strSection, "Ver", "0.0.0.0")
         strSection = "Setup"
         I = 0
-        ' CInt(Format(2, "")) yields 2, the drive type assumed when the key is absent.
-        K = GetIniInt(strSection, "DrvType", CInt(Format(2, "")))
+        ' 2 is the drive type assumed when the key is absent.
+        K = GetIniInt(strSection, "DrvType", 2)
         ' The type check runs only while a drive is connected. Answering Yes leaves before any
         ' control changes; No loads anyway.
         If bConnected Then

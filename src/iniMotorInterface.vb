@@ -18,8 +18,8 @@ Module iniMotorInterface
     strINIVersion = GetIniString(strSection, "Ver", "0.0.00")
     strSection = "Setup"
     J = 0
-    ' CInt(Format(2, "")) yields 2 when no drive type was saved.
-    L = GetIniInt(strSection, "DrvType", CInt(Format(2, "")))
+    ' 2 when no drive type was saved.
+    L = GetIniInt(strSection, "DrvType", 2)
     If bConnected Then
       If L <> iDrvType Then
         J = MsgBox("Saved Drive Type doesn't match Connect Drive Type" & vbCrLf & "Cancel Loading Setup Data?", vbCritical + vbYesNo, "Load Setup")

@@ -312,12 +312,12 @@ Module iniSPI_Interface
         lSPI_Top = GetIniLng(sSect, "Top", -1)
         ' Flags are stored as CInt of the Boolean, so True is written as -1 and read back as True,
         ' and 0 reads back as False.
-        bShowMD_DfltMsg = GetIniString(sSect, "MD_DFLTMSG", CStr(0))
+        bShowMD_DfltMsg = GetIniString(sSect, "MD_DFLTMSG", "0")
         bShowSP_DfltMsg = GetIniInt(sSect, "SP_DFLTMSG", 0)
         strSPI_Last_Connected = GetIniString(sSect, "LastConnected", "")
         'Com Port Information
         iStd_PortAddr = GetIniInt(sSect, "LPT_PORT", 0)
-        bNonStandard = GetIniString(sSect, "NONSTD", CStr(False))
+        bNonStandard = GetIniString(sSect, "NONSTD", "False")
         iNonStd_Port = GetIniInt(sSect, "NONSTD_LPT", 0)
         iNonStd_PortAddr = GetIniInt(sSect, "NONSTD_LPT_PORT", 0)
 
