@@ -299,7 +299,7 @@ Partial Public Class frmSPI_Interface
         If bInitializing Then Exit Sub
         Set_Changed(536870912UL, bAVGOK)
     End Sub
-    Friend Sub VM_CHanged()
+    Friend Sub VM_Changed()
         Dim i As Long
 
         If bProcessing Then Exit Sub
@@ -315,7 +315,7 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub txtVM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtVM.TextChanged
-        VM_CHanged()
+        VM_Changed()
 
     End Sub
 

@@ -3,7 +3,7 @@ Option Explicit On
 Partial Public Class frmSPI_Interface
     Inherits System.Windows.Forms.Form
 
-    Private Function strBinary_2_Text(ByVal iVal1 As Integer, ByVal iVal2 As Integer) As Object
+    Private Function strBinary_2_Text(ByVal iVal1 As Integer, ByVal iVal2 As Integer) As String
         'Two values. One significant, other not, convert to more
         'human readable format
 
@@ -793,7 +793,7 @@ Partial Public Class frmSPI_Interface
 
         ' Called after the new limits are set, so both use the new range.
         Call VI_Changed()
-        Call VM_CHanged()
+        Call VM_Changed()
 
     End Sub
 

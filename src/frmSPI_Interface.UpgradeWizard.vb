@@ -151,7 +151,7 @@ Partial Public Class frmSPI_Interface
     ''' device exchange at step 5, and the last sets the Cancel/Upgrade caption. Because step 5 can
     ''' advance iStep_Num to 6 in the second block, the caption block must stay last.
     ''' </summary>
-    Private Sub Process_Nxt_Prev(ByRef Index As Button)
+    Private Sub Process_Nxt_Prev(ByRef btnClicked As Button)
         Dim drFile_Ret As DialogResult, bOK As Boolean = Nothing
 
         txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)
@@ -186,7 +186,7 @@ Partial Public Class frmSPI_Interface
                 btnPrevious.Enabled = False
                 btnPrevious.Visible = True
                 btnNext.Visible = True
-                Index.Focus()
+                btnClicked.Focus()
             Case 6
                 btnPrevious.Visible = True
                 btnNext.Visible = False
