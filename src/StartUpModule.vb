@@ -1175,7 +1175,7 @@ Module StartUpModule
 						' "U".
 						strForceType = Mid(My.Application.CommandLineArgs().Item(iArg), 2, 1)
 						iDrvType = DRV_MICRO
-						iMDrive_Type = 2
+						iMDrive_Type = SPEED
 
 					Case "-h"
 						iDrvType = DRV_HLF_FUL
@@ -1183,12 +1183,12 @@ Module StartUpModule
 
 					Case "-H"
 						strForceType = Mid(My.Application.CommandLineArgs().Item(iArg), 2, 1)
-						iMDType = 3
+						iMDType = eMDTypes.MDALV
 						iMDrive_Type = MDRIVE
 
 					Case "-M"
 						strForceType = Mid(My.Application.CommandLineArgs().Item(iArg), 2, 1)
-						iMDType = 2
+						iMDType = eMDTypes.MIAVOption
 						iMDrive_Type = MDRIVE
 						' "-MF" sets strForceType to "MF", sets bMForce and turns on the PWM view.
 						' "-M" alone leaves it "M".

@@ -5,13 +5,13 @@ Public Class frmDefaults
     ''' </summary>
     Private Sub frmDefaults_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         If chkDefaults.Checked Then
-            If iMDrive_Type = 2 Then
+            If iMDrive_Type = SPEED Then
                 bShowSP_DfltMsg = 0
             Else
                 bShowMD_DfltMsg = 0
             End If
         Else
-            If iMDrive_Type = 2 Then
+            If iMDrive_Type = SPEED Then
                 bShowSP_DfltMsg = -1
             Else
                 bShowMD_DfltMsg = -1
@@ -22,7 +22,7 @@ Public Class frmDefaults
     Private Sub frmDefaults_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The box shows the opposite of the stored flag: it is ticked when asking is off.
         With chkDefaults
-            If iMDrive_Type = 2 Then
+            If iMDrive_Type = SPEED Then
                 If bShowSP_DfltMsg Then
                     .Checked = 0
                 Else

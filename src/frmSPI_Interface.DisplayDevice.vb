@@ -512,7 +512,7 @@ Partial Public Class frmSPI_Interface
                     btnFactory.Text = "Defaults"
                     ' The user ID appears in the motor title only for the device types and
                     ' versions tested here; otherwise only the version is shown.
-                    If (StartUpModule.sVer >= 2 And StartUpModule.iMDType <> 3 And StartUpModule.iMDType < 5) Or (StartUpModule.sVer > 2& And StartUpModule.iMDType >= 5) Then
+                    If (StartUpModule.sVer >= 2 And StartUpModule.iMDType <> eMDTypes.MDALV And StartUpModule.iMDType < eMDTypes.LIM) Or (StartUpModule.sVer > 2& And StartUpModule.iMDType >= eMDTypes.LIM) Then
                         If StartUpModule.sVer >= 3 Then
                             btnFactory.Text = "Factory"
                             gbxMotorInterface.Text = "Motor Interface (v" + StartUpModule.strSPCVersion + " " + StartUpModule.strUSER_ID + ") Motion Settings:"
@@ -533,8 +533,8 @@ Partial Public Class frmSPI_Interface
                     ' iArrayNum is passed to Display_Drv_Settings. It is 3 for type 2, or for
                     ' version 3 and up when the version is at least 2 and the type is not 3;
                     ' otherwise it is 0.
-                    If StartUpModule.sVer >= 2 And StartUpModule.iMDType <> 3 Then
-                        If StartUpModule.iMDType = 2 Or StartUpModule.sVer >= 3.0# Then
+                    If StartUpModule.sVer >= 2 And StartUpModule.iMDType <> eMDTypes.MDALV Then
+                        If StartUpModule.iMDType = eMDTypes.MIAVOption Or StartUpModule.sVer >= 3.0# Then
                             iArrayNum = 3   'Skip over EN_ACTIVE level from MN12,
                             ' The EN_ACTIVE setting is shown only after revision 30.02, matching
                             ' the enable byte read at 16.
@@ -549,11 +549,11 @@ Partial Public Class frmSPI_Interface
                     Else
                         iArrayNum = 0
                     End If
-                    If StartUpModule.iMDType = 2 Or StartUpModule.iMDType = 5 Then   'ACSM or MN12 device
+                    If StartUpModule.iMDType = eMDTypes.MIAVOption Or StartUpModule.iMDType = eMDTypes.LIM Then   'ACSM or MN12 device
                         ' The main settings view is only for type 5, or type 2 at version 3 or
                         ' later. Other devices fall through to the PWM, options or part/serial
                         ' number views.
-                        If mnuMain.Checked And (StartUpModule.iMDType = 5 Or (StartUpModule.iMDType = 2 And StartUpModule.sVer >= 3)) Then
+                        If mnuMain.Checked And (StartUpModule.iMDType = eMDTypes.LIM Or (StartUpModule.iMDType = eMDTypes.MIAVOption And StartUpModule.sVer >= 3)) Then
                             gbxMotorInterface.Visible = True
                             If bChangeValues Then
                                 StartUpModule.iMRC = SPI_Input(7)
@@ -637,7 +637,7 @@ Partial Public Class frmSPI_Interface
                                 End If  'use of forcing bMForce
                                 ' Only type 5, or type 2 at version 3 and up, shows No Save, and
                                 ' it is checked by default.
-                                If StartUpModule.iMDType = 5 Or (StartUpModule.iMDType = 2 And StartUpModule.sVer >= 3) Then
+                                If StartUpModule.iMDType = eMDTypes.LIM Or (StartUpModule.iMDType = eMDTypes.MIAVOption And StartUpModule.sVer >= 3) Then
                                     chkNoSave.Visible = True
                                     chkNoSave.Checked = True
                                 Else
@@ -684,7 +684,7 @@ Partial Public Class frmSPI_Interface
                             Else    'Motor has not been changed
                                 If mnuOptions.Checked Then
                                     gbxOptions_Interface.Visible = True
-                                    If StartUpModule.iMDType = 5 Or (StartUpModule.iMDType = 2 And StartUpModule.sVer >= 3) Then
+                                    If StartUpModule.iMDType = eMDTypes.LIM Or (StartUpModule.iMDType = eMDTypes.MIAVOption And StartUpModule.sVer >= 3) Then
                                         chkNoSave.Visible = True
                                         chkNoSave.Checked = True
                                     Else
@@ -720,7 +720,7 @@ Partial Public Class frmSPI_Interface
                                     StartUpModule.iOptions(2) = SPI_Input(iArrayNum + 2)
                                     nudOption_2.Value = StartUpModule.iOptions(2)
                                 Else    'mnuOptions.Checked
-                                    If mnuPN_SN.Checked And (StartUpModule.iMDType = 5 Or (StartUpModule.iMDType = 2 And StartUpModule.sVer >= 3)) Then
+                                    If mnuPN_SN.Checked And (StartUpModule.iMDType = eMDTypes.LIM Or (StartUpModule.iMDType = eMDTypes.MIAVOption And StartUpModule.sVer >= 3)) Then
                                         gbxPN_SN_Interface.Visible = True
                                         If StartUpModule.bShow_PNSN Then
                                             txtPartNumber.ReadOnly = False
@@ -792,7 +792,7 @@ Partial Public Class frmSPI_Interface
                                             ' version 2, and 16 or 17 for version 3 depending on
                                             ' revision. Revisions 30.02 up to 90, and revisions
                                             ' above 90.02, use 17.
-                                            If StartUpModule.iMDType = 2 Then           'ACSM
+                                            If StartUpModule.iMDType = eMDTypes.MIAVOption Then           'ACSM
                                                 If StartUpModule.sVer < 2.0# Then
                                                     iCtlHighStartPos = 0
                                                 Else

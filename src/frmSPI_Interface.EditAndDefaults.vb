@@ -248,7 +248,7 @@ Partial Public Class frmSPI_Interface
     ''' untouched.
     ''' </summary>
     Private Sub Set_Defaults(ByVal bNew As Boolean, Optional ByVal strFile As String = "")
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             If bNew = True Then
                 If mnuMain.Checked = True Then
                     iRange = 3
@@ -405,7 +405,7 @@ Partial Public Class frmSPI_Interface
                 nudOption_2.Text = "FF"
             End If
 
-        ElseIf iMDrive_Type = 1 Then
+        ElseIf iMDrive_Type = MDRIVE Then
             If bNew = True Then
                 If mnuMain.Checked = True Then
                     iMRC = 25
@@ -419,7 +419,7 @@ Partial Public Class frmSPI_Interface
                     iWarnTemp = 80
                     iEnable = 1
                 ElseIf mnuMotor.Checked = True Then
-                    If iMDType = 2 Then
+                    If iMDType = eMDTypes.MIAVOption Then
                         iPWMMSK = &H66
                         iPWMPER = 90
                         iPWMSFRQ = &HAA
@@ -454,7 +454,7 @@ Partial Public Class frmSPI_Interface
                 nudM_WTemp.Value = 80
                 rbtnM_EN_High.Checked = True
             ElseIf mnuMotor.Checked = True Then
-                If iMDType = 2 Then
+                If iMDType = eMDTypes.MIAVOption Then
                     txtMSK.Text = "102"
                     nudPER.Value = 90
                     txtSFRQ.Text = "170"
@@ -506,14 +506,14 @@ Partial Public Class frmSPI_Interface
         ' This runs only while the caption reads Factory. Type 1 reads factory.mot from the start
         ' folder. If that file is missing, the controls are refilled from the built-in defaults
         ' without changing stored values.
-        If iMDrive_Type = 1 And btnFactory.Text = "Factory" Then
+        If iMDrive_Type = MDRIVE And btnFactory.Text = "Factory" Then
             strFAC_SetupFile = strStart_Dir & "\factory.mot"
             If File.Exists(strFAC_SetupFile) = True Then
                 iniFactory.FAC_GetSetupInfo()
             Else
                 Set_Defaults(False)
             End If
-        ElseIf iMDrive_Type = 2 And btnFactory.Text = "Factory" Then
+        ElseIf iMDrive_Type = SPEED And btnFactory.Text = "Factory" Then
             ' Type 2 reads factory.osc. The input buttons below are set from the loaded iINP_Mode,
             ' and setting them raises the range handlers, which adjust units.
             strFAC_SetupFile = strStart_Dir & "\factory.osc"

@@ -65,7 +65,7 @@ Partial Public Class frmSPI_Interface
     Private Sub txtPartNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPartNumber.TextChanged
         ' Clearing the box does not mark the field changed.
         If txtPartNumber.TextLength <= 0 Then Exit Sub
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ' Drive type 2 uses different bit positions in the changed mask for the same field.
             Set_Changed(1073741824UL, True)
         Else
@@ -75,7 +75,7 @@ Partial Public Class frmSPI_Interface
 
     Private Sub txtSerialNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSerialNumber.TextChanged
         If txtSerialNumber.TextLength <= 0 Then Exit Sub
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             Set_Changed(2147483648UL, True)
         Else
             Set_Changed(524288UL, True)
@@ -85,7 +85,7 @@ Partial Public Class frmSPI_Interface
     Private Sub nudOption_0_2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudOption_2.GotFocus, nudOption_2.ValueChanged, nudOption_0.GotFocus, nudOption_0.ValueChanged, nudOption_1.GotFocus, nudOption_1.ValueChanged
         Dim i As Double
         Dim ulSet As ULong
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ' Character 11 of "nudOption_0" is the digit, so renaming these controls breaks the
             ' bit lookup. If there is no digit 0–2, ulSet stays 0 and no bit is marked.
             i = Val(Mid(sender.name, 11, 1))
@@ -122,7 +122,7 @@ Partial Public Class frmSPI_Interface
         Dim ulChgd As ULong
 
         If bProcessing Then Exit Sub
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulChgd = 8388608UL
         Else
             ulChgd = 8192UL
@@ -163,7 +163,7 @@ Partial Public Class frmSPI_Interface
         ' The guard is raised before the spin boxes are written, so their handlers that check
         ' bProcessing do not react to this update.
         bProcessing = True
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulChgd = 4194304UL
 
         Else
@@ -189,7 +189,7 @@ Partial Public Class frmSPI_Interface
         Dim ulChgd As ULong
 
         bProcessing = True
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulChgd = 1048576UL
 
         Else
@@ -216,7 +216,7 @@ Partial Public Class frmSPI_Interface
         If bProcessing Then Exit Sub
 
         bProcessing = True
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulChgd = 2097152UL
 
         Else
@@ -390,7 +390,7 @@ Partial Public Class frmSPI_Interface
             Case 1, 100, 108, 127, 180, 200
                 ' These selections are valid only for drive type 5 or version 3 and up. Text that
                 ' does not parse gives 0, which is rejected.
-                If iMDType = 5 Or sVer >= 3 Then
+                If iMDType = eMDTypes.LIM Or sVer >= 3 Then
                     bTest_MSEL = True
 
                 Else
@@ -538,7 +538,7 @@ Partial Public Class frmSPI_Interface
     Private Sub mskUserID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mskUserID.TextChanged
         Dim ulChgd As ULong
 
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulChgd = 524288UL
         Else
             ulChgd = 131072UL
@@ -552,7 +552,7 @@ Partial Public Class frmSPI_Interface
 
         ' Nothing is sent unless some bit is marked, except while initializing.
         If ulChanged <= 0 And Not bInitializing Then Exit Sub
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ' In the "Accept" state the button only signals completion and restores its label;
             ' nothing is sent.
             If btnSet.Text = "Accept" Then
@@ -663,7 +663,7 @@ Partial Public Class frmSPI_Interface
         Dim Index As Integer
 
 
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             lACCL = CLng(Val(txtA.Text))
             lVM = CLng(Val(txtVM.Text))
             lVI = CLng(Val(txtVI.Text))

@@ -39,7 +39,7 @@ Partial Public Class frmSPI_Interface
             iRetVal = 0
             ' Zero means no drive was seen before; answering No returns 6 before any drive state
             ' is changed.
-            If iMDrive_Type > 0 And iMDrive_Type <> 2 Then
+            If iMDrive_Type > 0 And iMDrive_Type <> SPEED Then
 
                 Result = MDMsgBox("Drive Type Changed." + ControlChars.CrLf + "Continue with New Drive?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton1, "Drive Type Changed")
                 If Result = Windows.Forms.DialogResult.No Then
@@ -48,7 +48,7 @@ Partial Public Class frmSPI_Interface
                 End If
             End If
             strSPI_Type = "Speed Control"
-            iMDrive_Type = 2
+            iMDrive_Type = SPEED
             strDrvTyp = Chr(SPI_Input(1))
             ' Command 8 leaves the version fields from the previous read.
             If iCommand <> 8 Then
@@ -120,7 +120,7 @@ Partial Public Class frmSPI_Interface
             iRetVal = 0
         ElseIf chDrvType = "M" Or chDrvType = "H" Or chDrvType = "L" Or chDrvType = "l" Or chDrvType = "h" Or chDrvType = "F" Then    'Motor & Lim feedback devices & Hub
             iRetVal = 0
-            If iMDrive_Type > 0 And iMDrive_Type <> 1 Then
+            If iMDrive_Type > 0 And iMDrive_Type <> MDRIVE Then
                 Result = MDMsgBox("Drive Type Changed." + ControlChars.CrLf + "Continue with New Drive?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton1, "Drive Type Changed")
                 If Result = Windows.Forms.DialogResult.No Then
                     iRetVal = 6
@@ -129,7 +129,7 @@ Partial Public Class frmSPI_Interface
             End If
 
             strSPI_Type = "Motor Interface"
-            iMDrive_Type = 1
+            iMDrive_Type = MDRIVE
             strDrvTyp = Chr(SPI_Input(1))
             ' 77 and 70 are "M" and "F"; only "F" shows the motor menu. "H", "l" and "h" fall
             ' through to MDALV.

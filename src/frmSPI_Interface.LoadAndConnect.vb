@@ -182,10 +182,10 @@ Partial Public Class frmSPI_Interface
     Private Sub mnuFileHistory_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim strFile As String = CType(sender, ToolStripMenuItem).Text
 
-        If iMDrive_Type = 1 Then
+        If iMDrive_Type = MDRIVE Then
             strMD_SetupFile = strFile
             MD_GetSetupInfo()
-        ElseIf iMDrive_Type = 2 Then
+        ElseIf iMDrive_Type = SPEED Then
             strSPC_SetupFile = strFile
             SPC_GetSetupInfo()
         Else

@@ -20,7 +20,7 @@ Partial Public Class frmSPI_Interface
             ' Else branch. The same bit means a different setting in each branch, e.g. &H4 is VI
             ' velocity here but motor selection there, so a caller must pick the bit for the
             ' current drive type.
-            If iMDrive_Type = 2 Then
+            If iMDrive_Type = SPEED Then
                 ' Select Case matches exact values, so ulVar must be one of the listed single
                 ' bits. A combined value matches no case: on the accepted path it changes nothing,
                 ' and on the fault path it is still ORed into ulFault without any control turning

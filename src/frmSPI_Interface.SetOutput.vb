@@ -62,7 +62,7 @@ Partial Public Class frmSPI_Interface
                     iPos += 4
             End Select
         ElseIf (iCommand And &HC0) = &H40 Then
-            If iMDrive_Type = 2 Then 'Arduino
+            If iMDrive_Type = SPEED Then
                 If (iCommand And &H20) Then
                     Select Case iCommand And &HF
                         Case 1
@@ -113,7 +113,7 @@ Partial Public Class frmSPI_Interface
                             End If
                     End Select
                 End If
-            ElseIf iMDrive_Type = 1 Then 'X++
+            ElseIf iMDrive_Type = MDRIVE Then
                 If iCommand And &H20 Then
                     Select Case iCommand And &HF
                         Case 1, 7
@@ -132,7 +132,7 @@ Partial Public Class frmSPI_Interface
                         ' sVer 3 and above take 19. iMDType 3 with sVer exactly 2 takes 9.
                         If sVer >= 3 Then
                             iT = 19
-                        ElseIf iMDType = 3 And sVer = 2 Then
+                        ElseIf iMDType = eMDTypes.MDALV And sVer = 2 Then
                             iT = 9
                         End If
                     Else
@@ -152,7 +152,7 @@ Partial Public Class frmSPI_Interface
             For iPos = 1 To iT
                 SPI_Output(iPos) = &HFF
             Next
-        ElseIf iMDrive_Type = 2 Then
+        ElseIf iMDrive_Type = SPEED Then
             If iCommand = &HE0 Then
                 iT = 10
             Else
@@ -634,7 +634,7 @@ Partial Public Class frmSPI_Interface
                     ' 11 slots cover the main table. iMDType 5 adds two slots, which are sent as
                     ' &HFF.
                     iT = &HB
-                    If iMDType = 5 Then iT += 2
+                    If iMDType = eMDTypes.LIM Then iT += 2
                     iChr = 1
                 End If
             Else
@@ -677,7 +677,7 @@ Partial Public Class frmSPI_Interface
                         Case 2, 5
                             ' Older iMDType 2 firmware takes four bytes and the checksum at slot
                             ' 5. Slots 6 to 8 pad with &HFF.
-                            If (iMDType = 2) And (sVer < 3) Then
+                            If (iMDType = eMDTypes.MIAVOption) And (sVer < 3) Then
                                 Select Case b
                                     Case 1
                                         Byte_Val = nudM_MRC.Value
@@ -765,7 +765,7 @@ Partial Public Class frmSPI_Interface
                                             End Select
                                     End Select
                                 ElseIf mnuPN_SN.Checked Then
-                                    ' Same part/serial number layout as the Arduino packet. With
+                                    ' Same part/serial number layout as the speed control packet. With
                                     ' iT = &H31 the packet ends at the checksum in slot 49.
                                     Select Case b
                                         Case Is <= 32

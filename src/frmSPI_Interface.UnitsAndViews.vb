@@ -470,8 +470,8 @@ Partial Public Class frmSPI_Interface
     ''' </summary>
     Private Sub HidePanels()
         gbxCommInterface.Visible = mnuComm.Checked
-        gbxMotorInterface.Visible = (mnuMain.Checked) And (iMDrive_Type <> 2)
-        gbxSpeedControlInterface.Visible = (mnuMain.Checked) And (iMDrive_Type = 2)
+        gbxMotorInterface.Visible = (mnuMain.Checked) And (iMDrive_Type <> SPEED)
+        gbxSpeedControlInterface.Visible = (mnuMain.Checked) And (iMDrive_Type = SPEED)
         gbxPN_SN_Interface.Visible = mnuPN_SN.Checked
         gbxPWM_Interface.Visible = mnuMotor.Checked
         gbxOptions_Interface.Visible = mnuOptions.Checked
@@ -527,7 +527,7 @@ Partial Public Class frmSPI_Interface
             mnuMain.Checked = True
             mnuAnalog.Visible = True
             HidePanels()
-            If (iMDrive_Type = 2) Then
+            If (iMDrive_Type = SPEED) Then
                 pnlSpeedControlInterface.Visible = False
                 gbxSpeedControlInterface.Visible = True
             Else
@@ -617,7 +617,7 @@ Partial Public Class frmSPI_Interface
                     sString = ""
                     ' The serial number comes from bytes 39-53, or 36-50 in a speed control's
                     ' layout. Bytes of 255 are dropped, and an all-255 result keeps "No SN".
-                    For lPlace = If(iMDrive_Type = 2, 36, 39) To If(iMDrive_Type = 2, 50, 53)
+                    For lPlace = If(iMDrive_Type = SPEED, 36, 39) To If(iMDrive_Type = SPEED, 50, 53)
                         If (SPI_Input(lPlace) <> 255) Then sString = sString & Chr(SPI_Input(lPlace))
                     Next
 
@@ -654,10 +654,10 @@ Partial Public Class frmSPI_Interface
             Select Case SPI_Input(1)
 
                 Case Asc("M"), Asc("F"), Asc("H"), Asc("L"), Asc("l"), Asc("h")
-                    If (iMDrive_Type = 1) Then bUPGRADE = True
+                    If (iMDrive_Type = MDRIVE) Then bUPGRADE = True
 
                 Case Asc("U"), Asc("u"), Asc("S"), Asc("s")
-                    If (iMDrive_Type = 2) Then bUPGRADE = True
+                    If (iMDrive_Type = SPEED) Then bUPGRADE = True
 
                 Case 36
                     bUPGRADE = True
@@ -811,7 +811,7 @@ Partial Public Class frmSPI_Interface
             ' B1 to 0 gives 8.
             lCurCTL = lCurCTL And (Not (2 ^ iTmp))
             lCurCTL = lCurCTL Or (lNewCTL * (2 ^ iTmp))
-            If (iMDrive_Type = 2) Then
+            If (iMDrive_Type = SPEED) Then
                 ' The change flag is bit 23 (8388608) for a speed control and bit 13 (8192)
                 ' otherwise. A value matching the current text passes 0 instead.
                 lNewCHG = 8388608

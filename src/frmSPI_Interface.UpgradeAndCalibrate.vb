@@ -228,7 +228,7 @@ Partial Public Class frmSPI_Interface
 
                                 Case 1
                                     'Send EOF only for drive type 1
-                                    If iDrvType = 1 Then iSendLine = -1
+                                    If iDrvType = DRV_NONE Then iSendLine = -1
                             End Select
                             If iSendLine <> 0 Then
                                 'Send file line
@@ -679,7 +679,7 @@ Partial Public Class frmSPI_Interface
 
         ' Ignores changes made while bProcessing is set.
         If bProcessing = True Then Exit Sub
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ulTmp = &HF00000UL
         Else
             ulTmp = &H3C00UL
@@ -697,11 +697,11 @@ Partial Public Class frmSPI_Interface
 
     Private Sub mnuSave_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles mnuSave.MouseUp
         ' Fixed file names in the start folder; drive types other than 1 and 2 save nothing.
-        If iMDrive_Type = 1 Then
+        If iMDrive_Type = MDRIVE Then
             strMD_SetupFile = strStart_Dir & "\MotorSetup.mot"
             MD_WriteSetupInfo()
             Add_FileHistory(strMD_SetupFile)
-        ElseIf iMDrive_Type = 2 Then
+        ElseIf iMDrive_Type = SPEED Then
             strSPC_SetupFile = strStart_Dir & "\SpeedControl.OSC"
             SPC_WriteSetupInfo()
             Add_FileHistory(strSPC_SetupFile)
@@ -714,9 +714,9 @@ Partial Public Class frmSPI_Interface
         Dim strTmp As String
 
         strTmp = ""
-        If iMDrive_Type = 1 Then
+        If iMDrive_Type = MDRIVE Then
             strTmp = strStart_Dir & "\MotorSetup.mot"
-        ElseIf iMDrive_Type = 2 Then
+        ElseIf iMDrive_Type = SPEED Then
             strTmp = strStart_Dir & "\SpeedControl.OSC"
         Else
             strTmp = ""
@@ -724,10 +724,10 @@ Partial Public Class frmSPI_Interface
 
         result = drGet_File(2, iMDrive_Type, strTmp)
         If result = DialogResult.Yes Then
-            If iMDrive_Type = 1 Then
+            If iMDrive_Type = MDRIVE Then
                 MD_GetSetupInfo()
                 Add_FileHistory(strMD_SetupFile)
-            ElseIf iMDrive_Type = 2 Then
+            ElseIf iMDrive_Type = SPEED Then
                 SPC_GetSetupInfo()
                 Add_FileHistory(strSPC_SetupFile)
             End If
@@ -746,7 +746,7 @@ Partial Public Class frmSPI_Interface
         If dblTemp = 1 Then
             lVMin = 200
             ' Drive types 3 and 4 get a 60000 maximum on range 1; all others get 100000.
-            If iDrvType = 3 Or iDrvType = 4 Then
+            If iDrvType = DRV_HLF_FUL Or iDrvType = DRV_DIRECT Then
                 lVMax = 60000
             Else
                 lVMax = 100000

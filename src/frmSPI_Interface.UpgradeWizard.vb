@@ -13,7 +13,7 @@ Partial Public Class frmSPI_Interface
     Private Sub Clear_Colors()
 
         ulChanged = 0
-        If iMDrive_Type = 2 Then
+        If iMDrive_Type = SPEED Then
             ' Speed Control
             txtA.ForeColor = Color.Black
             txtD.ForeColor = Color.Black
@@ -33,7 +33,7 @@ Partial Public Class frmSPI_Interface
             nudS_WTemp.ForeColor = Color.Black
             nudRange.ForeColor = Color.Black
 
-        ElseIf iMDrive_Type = 1 Then
+        ElseIf iMDrive_Type = MDRIVE Then
             ' Motor
             nudM_MRC.ForeColor = Color.Black
             nudM_MHC.ForeColor = Color.Black
@@ -68,12 +68,12 @@ Partial Public Class frmSPI_Interface
         ' When no file has been chosen yet, the default name is placed in strStart_Dir. For an
         ' unknown drive type strFile stays empty.
         Dim drFile_Ret As DialogResult, strFile As String = ""
-        If iMDrive_Type = 1 Then
+        If iMDrive_Type = MDRIVE Then
             If strMD_SetupFile.Length = 0 Then
                 strMD_SetupFile = strStart_Dir & "\MotorSetup.mot"
             End If
             strFile = strMD_SetupFile
-        ElseIf iMDrive_Type = 2 Then
+        ElseIf iMDrive_Type = SPEED Then
             If strSPC_SetupFile.Length = 0 Then
                 strSPC_SetupFile = strStart_Dir & "\SpeedControl.osc"
             End If

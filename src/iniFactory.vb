@@ -16,7 +16,7 @@ Module iniFactory
     Dim strSection As String
     Dim strVer As String
     With frmSPI_Interface
-      If iMDrive_Type = 1 Then
+      If iMDrive_Type = MDRIVE Then
         strSection = "Motor Interface"
         strINIVersion = GetIniString(strSection, "Ver", "0.0.0.0")
         strSection = "Setup"
@@ -69,7 +69,7 @@ Module iniFactory
             .txtCTL.Text = GetIniString(strSection, "PWMCTL", "46")
           End If
         End If
-      ElseIf iMDrive_Type = 2 Then
+      ElseIf iMDrive_Type = SPEED Then
         strSection = "Speed Control"
         strINIVersion = GetIniString(strSection, "Ver", "0.0.00")
         strSection = "Setup"
