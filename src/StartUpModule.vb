@@ -1645,7 +1645,7 @@ Module StartUpModule
 														Case MDRIVE
 															strUpgd_File = .FileName
 
-														Case 2
+														Case SPEED
 															strUpgd_File = .FileName
 
 													End Select
@@ -1690,12 +1690,12 @@ Module StartUpModule
 					.DefaultExt = ".osc"
 					.FilterIndex = 2
 
-				Case 3
+				Case UPGDFILE
 					Select Case iMDrive_Type
 						Case MDRIVE
 							.Title = "Select Motor Interface Upgrade File"
 
-						Case 2
+						Case SPEED
 							.Title = "Select Speed Control Upgrade File"
 
 					End Select

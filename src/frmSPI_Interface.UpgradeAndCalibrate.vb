@@ -31,13 +31,13 @@ Partial Public Class frmSPI_Interface
 
         btnX = btnUpgd_Cncl
 
-        If iStep_Num = 1 Then
+        If iStep_Num = SAVE_STP Then
             'was cancel
             Call End_UpGd()
 
-        ElseIf iStep_Num = 6 Then
+        ElseIf iStep_Num = UPGD_STP Then
             'Did upgrade?
-            If iStep_Num = 0 Then
+            If iStep_Num = WELCOME Then
                 'Done?
                 pbrPercent.Value = 0
                 Call End_UpGd()
@@ -722,7 +722,7 @@ Partial Public Class frmSPI_Interface
             strTmp = ""
         End If
 
-        result = drGet_File(2, iMDrive_Type, strTmp)
+        result = drGet_File(OPEN_FILE, iMDrive_Type, strTmp)
         If result = DialogResult.Yes Then
             If iMDrive_Type = MDRIVE Then
                 MD_GetSetupInfo()

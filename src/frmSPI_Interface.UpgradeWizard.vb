@@ -81,7 +81,7 @@ Partial Public Class frmSPI_Interface
         Else        ' iMDrive_Type unknown
         End If
 
-        drFile_Ret = drGet_File(1, iMDrive_Type, strFile)        ' SAVE File
+        drFile_Ret = drGet_File(SAVE_FILE, iMDrive_Type, strFile)
         ' Setup data is written only when the dialog returns Yes.
         If drFile_Ret = DialogResult.Yes Then
             Select Case iMDrive_Type
@@ -106,7 +106,7 @@ Partial Public Class frmSPI_Interface
         End If
         txtUpgdMsg.ForeColor = Color.Black
         iStep_Num = iStep_Num + 1
-        If iStep_Num = 1 Then       ' Skipped to reduce Upgd messages.
+        If iStep_Num = SAVE_STP Then       ' Skipped to reduce Upgd messages.
             iStep_Num = iStep_Num + 1
         End If
         Process_Nxt_Prev(btnNext)
@@ -123,7 +123,7 @@ Partial Public Class frmSPI_Interface
             iMsg_Dir = 2
             ' From step 6 this takes off 2, and the decrement below takes off 1 more, so Previous
             ' lands on step 3. That skips step 5, which would run the serial exchange again.
-            If iStep_Num = 6 Then
+            If iStep_Num = UPGD_STP Then
                 iStep_Num = iStep_Num - 2
                 btnNext.Visible = True
             Else
@@ -136,7 +136,7 @@ Partial Public Class frmSPI_Interface
 
         If iStep_Num > 0 Then
             iStep_Num = iStep_Num - 1
-            If iStep_Num = 1 Then
+            If iStep_Num = SAVE_STP Then
                 iStep_Num = iStep_Num - 1
                 txtUpgdMsg.ForeColor = Color.Blue
             End If
@@ -157,11 +157,11 @@ Partial Public Class frmSPI_Interface
         txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)
 
         Select Case iStep_Num
-            Case 2
+            Case SEL_FILE
                 btnPrevious.Enabled = True
                 ' Cancelling the file dialog exits here, so the caption block below is not run for
                 ' this click.
-                drFile_Ret = drGet_File(2, 3, strUpgd_File)    ' Does not affect file
+                drFile_Ret = drGet_File(OPEN_FILE, UPGDFILE, strUpgd_File)    ' Does not affect file
                 If drFile_Ret = DialogResult.Yes Then
                     ' On a wrong file, bGet_Upgd_Ver has already lowered iStep_Num and written a
                     ' red message. Hiding Next leaves Previous as the only way on.
@@ -178,16 +178,16 @@ Partial Public Class frmSPI_Interface
                     Exit Sub
                 End If
 
-            Case 5
+            Case EST_COMM
                 '   Assume no more input from user, so disable Buttons
-            Case 4
+            Case CYCL_PWR
                 txtUpgdMsg.ForeColor = Color.Blue
             Case Is < 1
                 btnPrevious.Enabled = False
                 btnPrevious.Visible = True
                 btnNext.Visible = True
                 btnClicked.Focus()
-            Case 6
+            Case UPGD_STP
                 btnPrevious.Visible = True
                 btnNext.Visible = False
             Case Is > 6
@@ -198,7 +198,7 @@ Partial Public Class frmSPI_Interface
         ' The exchange runs only when moving forward. Both buttons stay hidden while it runs, so
         ' no click can change iStep_Num in the middle of it.
         Select Case iStep_Num
-            Case 5
+            Case EST_COMM
                 ' Disable Previous, Next buttons
                 btnPrevious.Visible = False
                 btnNext.Visible = False
@@ -227,21 +227,21 @@ Partial Public Class frmSPI_Interface
                         btnUpgd_Cncl.Enabled = True
                     End If
                 End If
-            Case 7
+            Case ABRT_STP
 
         End Select
 
-        If iStep_Num = 1 Then
+        If iStep_Num = SAVE_STP Then
             btnUpgd_Cncl.Focus()
             btnUpgd_Cncl.Text = "Cancel"
-        ElseIf iStep_Num = 6 Then
+        ElseIf iStep_Num = UPGD_STP Then
             btnPrevious.Enabled = True
             btnPrevious.Visible = True
             btnNext.Visible = False
             btnUpgd_Cncl.Enabled = True
             btnUpgd_Cncl.Focus()
             btnUpgd_Cncl.Text = "Upgrade"
-        ElseIf iStep_Num < 6 Then
+        ElseIf iStep_Num < UPGD_STP Then
             btnUpgd_Cncl.Text = "Cancel"
         End If
 
