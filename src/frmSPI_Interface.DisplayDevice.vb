@@ -107,7 +107,7 @@ Partial Public Class frmSPI_Interface
                                 ' choices are hidden. The radio buttons below are read afterwards,
                                 ' so a checked rbtnA1_A2 replaces the source 2 set here.
                                 If SPI_Input(12) And 1 Then
-                                    StartUpModule.iADC_Src = 2
+                                    StartUpModule.iADC_Src = ADC_SRC_PWM
                                     rbtnA1.Visible = False  'ADC Source Selections choices
                                     rbtnA2.Visible = False
                                     gbxA1.Visible = False   'Generic source parameters
@@ -123,13 +123,13 @@ Partial Public Class frmSPI_Interface
                                 ' earlier value.
                                 If rbtnA1_A2.Checked Then
                                     If rbtnA1.Checked Then
-                                        StartUpModule.iADC_Src = 0
+                                        StartUpModule.iADC_Src = ADC_SRC_A1
                                     Else
-                                        StartUpModule.iADC_Src = 1
+                                        StartUpModule.iADC_Src = ADC_SRC_A2
                                     End If
                                 Else
                                     If rbtnPWM.Checked Then
-                                        StartUpModule.iADC_Src = 2
+                                        StartUpModule.iADC_Src = ADC_SRC_PWM
                                     End If
                                 End If
                             Case "S", "s"
@@ -138,7 +138,7 @@ Partial Public Class frmSPI_Interface
                                 rbtnA2.Visible = False
                                 gbxA2.Visible = False
                                 gbxOutputClock.Visible = False
-                                StartUpModule.iADC_Src = 0
+                                StartUpModule.iADC_Src = ADC_SRC_A1
                                 ' S frames have no source group, so the panel moves down 15 and
                                 ' shrinks by 15. Its bottom stays at 332 (13 + 319 = 28 + 304).
                                 pnlSpeedControlInterface.Top = 28
@@ -256,7 +256,7 @@ Partial Public Class frmSPI_Interface
                             ' 4-20, A2 0-5 and CW.
                             StartUpModule.iINP_Mode = SPI_Input(12)     'Input Selection
                             If StartUpModule.iINP_Mode And 1 Then       'bit 1 (LSB) = 1 then PWM Input
-                                StartUpModule.iADC_Src = 2
+                                StartUpModule.iADC_Src = ADC_SRC_PWM
                                 rbtnPWM.Checked = True
                             Else                                        'ADC Input
                                 rbtnA1_A2.Checked = True    'Clear PWM Input

@@ -521,7 +521,7 @@ Partial Public Class frmSPI_Interface
                 iniFactory.FAC_GetSetupInfo()
                 ' Bit 0 selects PWM, and iADC_Src is then 2. Otherwise the analog inputs are used.
                 If (iINP_Mode And &H1) <> 0 Then
-                    iADC_Src = 2
+                    iADC_Src = ADC_SRC_PWM
                     rbtnPWM.Checked = True
                 Else
                     rbtnA1_A2.Checked = True

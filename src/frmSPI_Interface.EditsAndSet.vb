@@ -241,7 +241,7 @@ Partial Public Class frmSPI_Interface
         If Not bFSOK Then
             ' And binds tighter than Or. The A2 4–20 mA test applies for source 1 whether or not
             ' rbtnA1_A2 is checked.
-            If (rbtnA1_A2.Checked And (rbtnA1_4_20.Checked And iADC_Src = 0) Or (rbtnA2_4_20.Checked And iADC_Src = 1)) Then
+            If (rbtnA1_A2.Checked And (rbtnA1_4_20.Checked And iADC_Src = ADC_SRC_A1) Or (rbtnA2_4_20.Checked And iADC_Src = ADC_SRC_A2)) Then
                 ' In 4–20 mA mode the lower limit rises from 1 to 206 counts; the upper limit
                 ' stays 1023.
                 If lFS(iADC_Src) >= 206 And lFS(iADC_Src) <= 1023 Then bFSOK = True
@@ -264,7 +264,7 @@ Partial Public Class frmSPI_Interface
             Index = 1
             lCtr(iADC_Src) = lSetM3K_ADValue(Index, iUnits(iADC_Src, Index)) 'Convert Percent to counts
 
-            If rbtnA1_A2.Checked And (rbtnA1_4_20.Checked And iADC_Src = 0) Or (rbtnA2_4_20.Checked And iADC_Src = 1) Then
+            If rbtnA1_A2.Checked And (rbtnA1_4_20.Checked And iADC_Src = ADC_SRC_A1) Or (rbtnA2_4_20.Checked And iADC_Src = ADC_SRC_A2) Then
                 ' 4–20 mA mode requires 205 (&HCD) to 1022 counts; otherwise only the upper limit
                 ' of 1022 applies.
                 If lCtr(iADC_Src) >= &HCD And lCtr(iADC_Src) <= 1022 Then bCTROK = True

@@ -157,7 +157,7 @@ Partial Public Class frmSPI_Interface
             gbxA2.Enabled = False
             gbxA1.Enabled = True
             ' iADC_Src must be set first because the display and unit calls index by it.
-            iADC_Src = 0
+            iADC_Src = ADC_SRC_A1
             Show_ADC_Settings()
             SetUnits()
         End If
@@ -168,7 +168,7 @@ Partial Public Class frmSPI_Interface
 
             gbxA2.Enabled = True
             gbxA1.Enabled = False
-            iADC_Src = 1
+            iADC_Src = ADC_SRC_A2
             Show_ADC_Settings()
             SetUnits()
         End If
@@ -188,11 +188,11 @@ Partial Public Class frmSPI_Interface
             If (rbtnA1.Checked) Then
                 gbxA1.Enabled = True
                 gbxA2.Enabled = False
-                iADC_Src = 0
+                iADC_Src = ADC_SRC_A1
             Else
                 gbxA1.Enabled = False
                 gbxA2.Enabled = True
-                iADC_Src = 1
+                iADC_Src = ADC_SRC_A2
             End If
             Show_ADC_Settings()
             SetUnits()
@@ -207,7 +207,7 @@ Partial Public Class frmSPI_Interface
             gbxA1.Visible = False
             gbxA2.Visible = False
             ' Source 2 is PWM, which hides the analog selectors.
-            iADC_Src = 2
+            iADC_Src = ADC_SRC_PWM
             Show_ADC_Settings()
             SetUnits()
         End If
