@@ -152,7 +152,7 @@ Partial Public Class frmSPI_Interface
     ''' advance iStep_Num to 6 in the second block, the caption block must stay last.
     ''' </summary>
     Private Sub Process_Nxt_Prev(ByRef btnClicked As Button)
-        Dim drFile_Ret As DialogResult, bOK As Boolean = Nothing
+        Dim drFile_Ret As DialogResult, bOK As Boolean
 
         txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)
 
@@ -213,7 +213,7 @@ Partial Public Class frmSPI_Interface
                             btnNext.Visible = True
                             ' On success this moves straight to step 6 and shows that step's
                             ' message, with no extra Next click.
-                            iStep_Num += +1
+                            iStep_Num += 1
                             txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)
                         End If
 
@@ -489,16 +489,14 @@ Partial Public Class frmSPI_Interface
     ''' Digits are weighted from the right, so "1A" gives 1*16 + 10 = 26. An empty string returns 0.
     ''' </summary>
     Private Function lHex2Dec(ByVal strHex As String) As Long
-        Dim strWorking As String
         Dim lDecimal As Long, lHexDigit As Long
         Dim icnt As Integer, i As Integer
 
         icnt = 0
         lDecimal = 0
         If Len(strHex) Then
-            strWorking = strHex
-            For i = Len(strWorking) To 1 Step -1
-                lHexDigit = Asc(UCase(Mid(strWorking, i, 1)))
+            For i = Len(strHex) To 1 Step -1
+                lHexDigit = Asc(UCase(Mid(strHex, i, 1)))
                 If lHexDigit >= Asc("A") Then
                     lHexDigit = lHexDigit - Asc("A") + 10
                 Else
