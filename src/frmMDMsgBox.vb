@@ -33,21 +33,21 @@ Public Class frmMDMsgBox
         ' The low four bits pick the buttons as in MsgBoxStyle: 0 OK, 1 OK/Cancel, 3
         ' Yes/No/Cancel, 4 Yes/No.
         Select Case iMsgBoxStyle And &HF
-            Case 0
+            Case MsgBoxStyle.OkOnly
                 btnYes.Visible = False
                 btnCancel.Visible = False
                 btnOK.Text = "Ok"
                 btnOK.Visible = True
                 btnOK.Focus()
-            Case 1
+            Case MsgBoxStyle.OkCancel
                 btnYes.Visible = False
                 btnOK.Text = "Ok"
                 btnOK.Visible = True
                 btnCancel.Text = "Cancel"
                 btnCancel.Visible = True
                 btnCancel.Focus()
-            Case 2
-            Case 3
+            Case MsgBoxStyle.AbortRetryIgnore
+            Case MsgBoxStyle.YesNoCancel
                 btnYes.Visible = True
                 ' In the Yes/No styles btnOK becomes No, and its click returns No.
                 btnOK.Text = "No"
@@ -55,62 +55,62 @@ Public Class frmMDMsgBox
                 btnCancel.Text = "Cancel"
                 btnCancel.Visible = True
                 btnCancel.Focus()
-            Case 4
+            Case MsgBoxStyle.YesNo
                 btnCancel.Visible = False
                 btnOK.Text = "No"
                 btnOK.Visible = True
                 btnYes.Visible = True
                 btnYes.Focus()
-            Case 5
+            Case MsgBoxStyle.RetryCancel
         End Select
         ' Bits &H70 pick the icon; the indexes follow the image list order of error, help, warning
         ' and info.
         Select Case (iMsgBoxStyle And &H70)
-            Case &H10
+            Case MsgBoxStyle.Critical
                 lblImage.ImageIndex = 0
-            Case &H20
+            Case MsgBoxStyle.Question
                 lblImage.ImageIndex = 1
-            Case &H30
+            Case MsgBoxStyle.Exclamation
                 lblImage.ImageIndex = 2
-            Case &H40
+            Case MsgBoxStyle.Information
                 lblImage.ImageIndex = 3
         End Select
     End Sub
 
     Private Sub btnYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYes.Click
         Select Case (iMsgBoxStyle And &HF)
-            Case 0
-            Case 1
-            Case 2
-            Case 3, 4
+            Case MsgBoxStyle.OkOnly
+            Case MsgBoxStyle.OkCancel
+            Case MsgBoxStyle.AbortRetryIgnore
+            Case MsgBoxStyle.YesNoCancel, MsgBoxStyle.YesNo
                 MBR = Microsoft.VisualBasic.MsgBoxResult.Yes
-            Case 5
+            Case MsgBoxStyle.RetryCancel
         End Select
         Me.Dispose()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Select Case (iMsgBoxStyle And &HF)
-            Case 0, 1
+            Case MsgBoxStyle.OkOnly, MsgBoxStyle.OkCancel
                 MBR = Microsoft.VisualBasic.MsgBoxResult.Ok
-            Case 2
-            Case 3, 4
+            Case MsgBoxStyle.AbortRetryIgnore
+            Case MsgBoxStyle.YesNoCancel, MsgBoxStyle.YesNo
                 MBR = Microsoft.VisualBasic.MsgBoxResult.No
-            Case 5
+            Case MsgBoxStyle.RetryCancel
         End Select
         Me.Dispose()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Select Case (iMsgBoxStyle And &HF)
-            Case 0
-            Case 1
+            Case MsgBoxStyle.OkOnly
+            Case MsgBoxStyle.OkCancel
                 MBR = Microsoft.VisualBasic.MsgBoxResult.Cancel
-            Case 2
-            Case 3
+            Case MsgBoxStyle.AbortRetryIgnore
+            Case MsgBoxStyle.YesNoCancel
                 MBR = Microsoft.VisualBasic.MsgBoxResult.Cancel
-            Case 4
-            Case 5
+            Case MsgBoxStyle.YesNo
+            Case MsgBoxStyle.RetryCancel
         End Select
         Me.Dispose()
     End Sub
