@@ -34,7 +34,7 @@ Module iniSN_PWM_Settings
     Dim T As Date
     Dim strDir As String
     Dim I As Integer
-    Dim strFname As String
+    Dim strSection As String
 
     strDir = CurDir()
 
@@ -52,24 +52,24 @@ Module iniSN_PWM_Settings
       FileClose(I)
 
       strIniFileName = strSN_PWM_InfoFile
-      strFname = "SPI_Interface"
-      J = WriteIniString(strFname, "Ver", strVersion)
+      strSection = "SPI_Interface"
+      J = WriteIniString(strSection, "Ver", strVersion)
     End If
 
     strIniFileName = strSN_PWM_InfoFile
     T = Now
 
     ' Saving a serial that is already present replaces its keys.
-    strFname = strTmpSN
-    J = WriteIniString(strFname, "Date", T.ToShortDateString)
-    J = WriteIniString(strFname, "Time", T.ToLongTimeString)
+    strSection = strTmpSN
+    J = WriteIniString(strSection, "Date", T.ToShortDateString)
+    J = WriteIniString(strSection, "Time", T.ToLongTimeString)
     ' Each value is saved as two hex digits. 10 becomes "0A", while 300 (hex 12C) becomes "2C" and
     ' loses its high digit.
-    J = WriteIniString(strFname, "PWMMSK", Right$("00" & Hex(iTmpMSK), 2))
-    J = WriteIniString(strFname, "PWMPER", Right$("00" & Hex(iTmpPER), 2))
-    J = WriteIniString(strFname, "PWMSFRQ", Right$("00" & Hex(iTmpSFRQ), 2))
-    J = WriteIniString(strFname, "PWMCTL", Right$("00" & Hex(iTmpCTL), 2))
-    J = WriteIniString(strFname, "DrvType", strDrvType)
+    J = WriteIniString(strSection, "PWMMSK", Right$("00" & Hex(iTmpMSK), 2))
+    J = WriteIniString(strSection, "PWMPER", Right$("00" & Hex(iTmpPER), 2))
+    J = WriteIniString(strSection, "PWMSFRQ", Right$("00" & Hex(iTmpSFRQ), 2))
+    J = WriteIniString(strSection, "PWMCTL", Right$("00" & Hex(iTmpCTL), 2))
+    J = WriteIniString(strSection, "DrvType", strDrvType)
 
     ChDir(strDir)
     On Error GoTo 0
