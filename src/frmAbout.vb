@@ -15,9 +15,9 @@ Public Class frmAbout
     End Sub
 
     Private Sub frmAbout_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim strTemp As String
+        Dim strProductName As String
 
-        strTemp = My.Application.Info.ProductName.ToString
+        strProductName = My.Application.Info.ProductName
 
         Try
             ' Each link label starts with one link over its whole text; it is swapped for one
@@ -37,14 +37,14 @@ Public Class frmAbout
 
             Me.Text = "About " & My.Application.Info.ProductName
 
-            lblName.Text = strTemp
-            lblName2.Text = strTemp
-            lblName3.Text = strTemp
-            lblName4.Text = strTemp
+            lblName.Text = strProductName
+            lblName2.Text = strProductName
+            lblName3.Text = strProductName
+            lblName4.Text = strProductName
 
-            lblDesc.Text = My.Application.Info.Description.ToString
+            lblDesc.Text = My.Application.Info.Description
             lblVersion.Text = "Assembly Version: " & My.Application.Info.Version.ToString
-            lblCopyright.Text = My.Application.Info.Copyright.ToString
+            lblCopyright.Text = My.Application.Info.Copyright
 
             lblCurDir.Text = "Application Location: " & strApp_Dir
             ' The tooltip copies the label text as it is now, so later changes to the label do not
