@@ -1072,8 +1072,8 @@ Module StartUpModule
 	Friend lFile_Size As Long
 	Friend bUpgd_OK As Boolean
 	Friend strUSBtoSPI_Ver As String
-	Friend strCmnd() As Byte
-	Friend strResp() As Byte
+	Friend bytCmnd() As Byte
+	Friend bytResp() As Byte
 	Friend bUseMSComm As Boolean
 
 	Friend strLPTPort As String = ""
@@ -1315,21 +1315,21 @@ Module StartUpModule
 				' The frame is DLE, 1, the payload length (iCt + 1), SPI_Output(0) through
 				' SPI_Output(iCt), DLE, EOT: iCt + 6 bytes in all. For iCt = 8 that is 14 bytes.
 				' SPI_Output must hold indices 0 to iCt, and each value must fit in a byte.
-				ReDim strCmnd(iCt + 5)
+				ReDim bytCmnd(iCt + 5)
 
-				strCmnd(0) = DLE
-				strCmnd(1) = 1
-				strCmnd(2) = iCt + 1
+				bytCmnd(0) = DLE
+				bytCmnd(1) = 1
+				bytCmnd(2) = iCt + 1
 				For icnt = 0 To iCt
-					strCmnd(3 + icnt) = SPI_Output(icnt)
+					bytCmnd(3 + icnt) = SPI_Output(icnt)
 				Next
 
-				strCmnd(4 + iCt) = DLE
-				strCmnd(5 + iCt) = EOT
+				bytCmnd(4 + iCt) = DLE
+				bytCmnd(5 + iCt) = EOT
 
-				.Comm.Write(strCmnd, 0, strCmnd.Length)
+				.Comm.Write(bytCmnd, 0, bytCmnd.Length)
 
-				ReDim strResp(iCt + 5)
+				ReDim bytResp(iCt + 5)
 
 				' Each pass waits 2 ms and takes 10 (bNT) or 55 off the count. That gives about
 				' 100 passes (200 ms) on NT and 19 passes (38 ms) otherwise.
@@ -1356,15 +1356,15 @@ Module StartUpModule
 				' The array gets BytesToRead + 1 elements. Read fills all but the last, which
 				' stays 0 and is copied into SPI_Input like the rest; bytes arriving meanwhile
 				' are left for the next read.
-				ReDim strResp(.Comm.BytesToRead)
+				ReDim bytResp(.Comm.BytesToRead)
 
-				.Comm.Read(strResp, 0, UBound(strResp))
+				.Comm.Read(bytResp, 0, UBound(bytResp))
 
 				' The first four reply bytes are skipped: reply byte 4 lands in SPI_Input(1), byte
-				' n in SPI_Input(n - 3). SPI_Input must reach index UBound(strResp) - 3, because
+				' n in SPI_Input(n - 3). SPI_Input must reach index UBound(bytResp) - 3, because
 				' under Resume Next writes past its bound are dropped without notice.
-				For icnt = 4 To UBound(strResp)
-					SPI_Input(icnt - 3) = strResp(icnt)
+				For icnt = 4 To UBound(bytResp)
+					SPI_Input(icnt - 3) = bytResp(icnt)
 				Next
 
 			Else
