@@ -980,9 +980,6 @@ Module StartUpModule
 
 	'BkSpt09 Setting an SPI SETUP 
 	Friend strFAC_SetupFile As String = ""  'BkSpt09 SPI factory based setup file
-	''' <summary>
-	''' A bound of 3 gives four elements, 0 to 3.
-	''' </summary>
 	Friend lFullScale(3) As Long
 	Friend lCenter(3) As Long
 	Friend iDB(3) As Integer
@@ -1078,9 +1075,6 @@ Module StartUpModule
 
 	Friend strLPTPort As String = ""
 	Friend strUSBPort As String = ""
-	''' <summary>
-	''' A bound of 20 gives 21 entries, 0 to 20.
-	''' </summary>
 	Friend bPortAvail(20) As Boolean
 	Friend iMDType As Integer = 0
 	Friend bShowMD_DfltMsg As Boolean = False

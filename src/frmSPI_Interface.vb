@@ -14,11 +14,6 @@ Partial Public Class frmSPI_Interface
     Friend WithEvents nudOption_0 As System.Windows.Forms.NumericUpDown
     Friend WithEvents nudOption_1 As System.Windows.Forms.NumericUpDown
 
-    ''' <summary>
-    ''' A MaskedTextBox returns Text shaped by its TextMaskFormat, so prompt and literal characters
-    ''' may or may not be included. MaskCompleted tells whether every required position has been
-    ''' filled, and a partly typed entry is still returned without error.
-    ''' </summary>
     Friend WithEvents txtCTL As System.Windows.Forms.MaskedTextBox
     Friend WithEvents txtSFRQ As System.Windows.Forms.MaskedTextBox
     Friend WithEvents txtMSK As System.Windows.Forms.MaskedTextBox
@@ -29,10 +24,6 @@ Partial Public Class frmSPI_Interface
     Friend WithEvents mnuSaveAs As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tssFiles As System.Windows.Forms.ToolStripSeparator
-    ''' <summary>
-    ''' FileName is meaningful only after ShowDialog returns DialogResult.OK. If the user cancels,
-    ''' the previous FileName stays in place.
-    ''' </summary>
     Friend WithEvents sfdSPI As System.Windows.Forms.SaveFileDialog
     Friend WithEvents ofdSPI As System.Windows.Forms.OpenFileDialog
     Friend WithEvents txtUpgdMsg As System.Windows.Forms.RichTextBox
@@ -49,25 +40,10 @@ Partial Public Class frmSPI_Interface
     Friend WithEvents nudRange As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblRange As System.Windows.Forms.Label
 
-    ''' <summary>
-    ''' An array declared without bounds is Nothing until it is assigned or given a size with ReDim.
-    ''' Reading its Length or an element before that throws NullReferenceException.
-    ''' </summary>
     Private PS() As StartUpModule.PORT
-    ''' <summary>
-    ''' Boolean fields start as False when the form is constructed.
-    ''' </summary>
     Private bDelayDone As Boolean
-    ''' <summary>
-    ''' Both bounds are fixed when the array is sized. ReDim Preserve can change only the last
-    ''' dimension, so adding rows requires a fresh ReDim, which loses the existing contents.
-    ''' </summary>
     Private iUnits(2, 2) As Integer
     Private iWin As Integer
-    ''' <summary>
-    ''' ULong ranges from 0 to 2^64 - 1. With the default integer overflow checks, any arithmetic
-    ''' that would go below zero throws OverflowException instead of wrapping.
-    ''' </summary>
     Private ulChanged As ULong
     Private ulFault As ULong
     Private ulA2_Fault As ULong
