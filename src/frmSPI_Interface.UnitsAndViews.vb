@@ -698,19 +698,19 @@ Partial Public Class frmSPI_Interface
             ReDim SPI_Output(100)
             ReDim SPI_Input(100)
             Select Case iMDrive_Type
-                Case 2
+                Case SPEED
                     strSPI_Type = "Speed Control"
-                    iUpgdType = 5
+                    iUpgdType = MDO_UPGRADE
 
-                Case 1
+                Case MDRIVE
                     strSPI_Type = "Motor Interface"
-                    iUpgdType = 4
+                    iUpgdType = MDM_UPGRADE
 
                 ' An unrecognised drive is forced to type 3 with upgrade type 6.
                 Case Else
                     strSPI_Type = "Unknown"
                     iMDrive_Type = 3
-                    iUpgdType = 6
+                    iUpgdType = MDX_UPGRADE
             End Select
             ' Nine messages, 0-8, indexed by iStep_Num.
             ReDim strUpgd_Msgs(8)
@@ -724,7 +724,7 @@ Partial Public Class frmSPI_Interface
             strUpgd_Msgs(6) = "Step 6:" & vbCrLf & SPACE & "Press UPGRADE Button to Start"
             strUpgd_Msgs(7) = "Step 7:" & vbCrLf & SPACE & "Press ABORT to Abort Upgrade"
             strUpgd_Msgs(8) = "Step 8:" & vbCrLf & SPACE & "Reseting " & strSPI_Type & vbCrLf & SPACE & "Press DONE, then Select Port/Reconnect"
-            iMsg_Dir = 2
+            iMsg_Dir = MSG_PREV
             iStep_Num = 0
 
             txtUpgdMsg.Text = strUpgd_Msgs(iStep_Num)

@@ -54,7 +54,7 @@ Partial Public Class frmSPI_Interface
 
                 If bUpgd_OK = False Then
                     bUpgrading = False
-                    Write_ERROR(5)
+                    Write_ERROR(UPGD_FAILED)
                 Else
                     txtUpgdMsg.Text = ""
                     txtUpgdMsg.SelectionStart = 0
@@ -72,7 +72,7 @@ Partial Public Class frmSPI_Interface
             ' it on its next pass and sends the abort record.
             If bUpgrading = True Then
                 bUpgrading = False
-                Write_ERROR(2)
+                Write_ERROR(UPGD_ABORTED)
                 btnNext.Visible = False
                 btnPrevious.Visible = False
             Else
@@ -345,10 +345,10 @@ Partial Public Class frmSPI_Interface
                 bRtns = True
             Else
                 bRtns = False
-                Write_ERROR(4)        'world not ending error
+                Write_ERROR(LOST_COMM)      'world not ending error
             End If
         Else
-            Write_ERROR(4)        'world not ending error
+            Write_ERROR(LOST_COMM)      'world not ending error
 
         End If
 

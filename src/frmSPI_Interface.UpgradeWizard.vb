@@ -85,10 +85,10 @@ Partial Public Class frmSPI_Interface
         ' Setup data is written only when the dialog returns Yes.
         If drFile_Ret = DialogResult.Yes Then
             Select Case iMDrive_Type
-                Case 1
+                Case MDRIVE
                     MD_WriteSetupInfo()
                     Add_FileHistory(strMD_SetupFile)
-                Case 2
+                Case SPEED
                     SPC_WriteSetupInfo()
                     Add_FileHistory(strSPC_SetupFile)
             End Select
@@ -101,8 +101,8 @@ Partial Public Class frmSPI_Interface
     ''' lands on 2.
     ''' </summary>
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
-        If iMsg_Dir = 2 Then
-            iMsg_Dir = 1
+        If iMsg_Dir = MSG_PREV Then
+            iMsg_Dir = MSG_NEXT
         End If
         txtUpgdMsg.ForeColor = Color.Black
         iStep_Num = iStep_Num + 1
@@ -119,8 +119,8 @@ Partial Public Class frmSPI_Interface
     ''' forward switches it and may jump further back.
     ''' </summary>
     Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.Click
-        If iMsg_Dir = 1 Then
-            iMsg_Dir = 2
+        If iMsg_Dir = MSG_NEXT Then
+            iMsg_Dir = MSG_PREV
             ' From step 6 this takes off 2, and the decrement below takes off 1 more, so Previous
             ' lands on step 3. That skips step 5, which would run the serial exchange again.
             If iStep_Num = UPGD_STP Then
@@ -203,7 +203,7 @@ Partial Public Class frmSPI_Interface
                 btnPrevious.Visible = False
                 btnNext.Visible = False
                 bComm_Ok = False
-                If iMsg_Dir = 1 Then
+                If iMsg_Dir = MSG_NEXT Then
                     bOK = bEstablish_COMM()
                     If bOK Then
                         bOK = bGet_Serial_Number()
@@ -445,13 +445,13 @@ Partial Public Class frmSPI_Interface
         Dim strWr_Error As String = ""
 
         Select Case iError_Num
-            Case 1  ' File Not found
+            Case NO_UPGD_FILE
                 strWr_Error = vbCrLf & "         Could not find Upgrade File" & vbCrLf & _
                 "        Press CANCEL to EXIT Program"""
-            Case 2
+            Case UPGD_ABORTED
                 strWr_Error = vbCrLf & "              ABORTED UPGRADE"
-            Case 4
-            Case 5
+            Case LOST_COMM
+            Case UPGD_FAILED
                 strWr_Error = "UPGRADE Failed!" & vbCrLf & "Verify that you have the correct file." & vbCrLf & _
                     "Then rerun ""Upgrade!"""
         End Select
@@ -476,7 +476,7 @@ Partial Public Class frmSPI_Interface
                 FileOpen(iUpgd_FileNum, StartUpModule.strUpgd_File, OpenMode.Input, OpenAccess.Read, OpenShare.LockWrite)
                 bOpen_Upgd_File = True
             Else
-                Write_ERROR(1)
+                Write_ERROR(NO_UPGD_FILE)
                 bOpen_Upgd_File = False
             End If
         Else
