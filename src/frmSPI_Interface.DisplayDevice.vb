@@ -20,10 +20,10 @@ Partial Public Class frmSPI_Interface
         ' includes a NumericUpDown value outside its range or an index past the end of SPI_Input.
         ' A control can then keep its previous value while later fields still update.
         On Error Resume Next
-        Comm_Fault(0)
+        Comm_Fault(NO_FAULT)
         StartUpModule.iFault = iGetSettings(True, iSPI_Cmd)
         ' Codes 0 and 9 both go on to parse the reply; tool tips are set only for code 0.
-        If StartUpModule.iFault = 0 Or StartUpModule.iFault = 9 Then   'Got buffer or user requested
+        If StartUpModule.iFault = 0 Or StartUpModule.iFault = NOT_PROGRAMMED Then   'Got buffer or user requested
             If StartUpModule.iFault = 0 Then
                 'Set Tool tip text
                 With TTP
@@ -838,7 +838,7 @@ Partial Public Class frmSPI_Interface
                         cboFault.Visible = True
                     End If    'Mn12 device
             End Select  'Chr(SPI_Input(1))
-        ElseIf StartUpModule.iFault = 9 Then   'Upgrade request
+        ElseIf StartUpModule.iFault = NOT_PROGRAMMED Then   'Upgrade request
             mnuUpgrade_Click(vbNullString, New System.EventArgs())
         ElseIf StartUpModule.iFault = 6 Then    'Device did not respond correctly
             'Force default drive type settings

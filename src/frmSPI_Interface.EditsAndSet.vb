@@ -606,7 +606,7 @@ Partial Public Class frmSPI_Interface
                     Delay_MSec(1000)
                     Recall_Current_View()
                 Else
-                    Comm_Fault(1)
+                    Comm_Fault(COMM_LOST)
                 End If
                 UseWaitCursor = False
             End If

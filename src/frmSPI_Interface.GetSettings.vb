@@ -43,7 +43,7 @@ Partial Public Class frmSPI_Interface
 
                 Result = MDMsgBox("Drive Type Changed." + ControlChars.CrLf + "Continue with New Drive?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton1, "Drive Type Changed")
                 If Result = Windows.Forms.DialogResult.No Then
-                    iRetVal = 6
+                    iRetVal = UNKNOWN_DRIVE
                     Return iRetVal
                 End If
             End If
@@ -123,7 +123,7 @@ Partial Public Class frmSPI_Interface
             If iMDrive_Type > 0 And iMDrive_Type <> MDRIVE Then
                 Result = MDMsgBox("Drive Type Changed." + ControlChars.CrLf + "Continue with New Drive?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton1, "Drive Type Changed")
                 If Result = Windows.Forms.DialogResult.No Then
-                    iRetVal = 6
+                    iRetVal = UNKNOWN_DRIVE
                     Return iRetVal
                 End If
             End If
@@ -164,15 +164,15 @@ Partial Public Class frmSPI_Interface
                 End If
             End If
         ElseIf chDrvType = "$" Then                'Initial, not programmed device
-            iRetVal = 9
+            iRetVal = NOT_PROGRAMMED
         ElseIf SPI_Input(0) = SPI_Output(0) Then
-            iRetVal = 8
+            iRetVal = LOOP_BACK_CONNECTED
         ElseIf SPI_Input(0) = &H0 Then
-            iRetVal = 7
+            iRetVal = NOT_POWERED
         ElseIf SPI_Input(0) = &HFF Then
-            iRetVal = 3
+            iRetVal = NOT_CONNECTED
         Else
-            iRetVal = 2
+            iRetVal = NO_COMM
         End If
         Return iRetVal
     End Function

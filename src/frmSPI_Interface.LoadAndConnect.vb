@@ -259,7 +259,7 @@ Partial Public Class frmSPI_Interface
         lblMessage.Text = ""
 
         ' Starts at 2 so a port name that is neither a COM name nor a /dev/ path ends in
-        ' Comm_Fault(2).
+        ' Comm_Fault(NO_COMM).
         Dim Result As Integer = 2
 
         ' A forced drive type skips the port entirely: defaults are loaded and the result counts
@@ -292,7 +292,7 @@ Partial Public Class frmSPI_Interface
 
                         ' Both 0 (settings read) and 9 (upgrade needed) mean the drive answered,
                         ' so the port is remembered.
-                        If Result = 0 Or Result = 9 Then
+                        If Result = 0 Or Result = NOT_PROGRAMMED Then
 
                             strUSBPort = PortSetting.Name
                         End If
@@ -307,11 +307,11 @@ Partial Public Class frmSPI_Interface
 
         ' 0 means connected, 9 starts a firmware upgrade, and any other value, including an error
         ' number from Open, is a comm fault.
-        If Result <> 0 And Result <> 9 Then
+        If Result <> 0 And Result <> NOT_PROGRAMMED Then
 
-            Comm_Fault(2)
+            Comm_Fault(NO_COMM)
 
-        ElseIf Result = 9 Then
+        ElseIf Result = NOT_PROGRAMMED Then
 
             bUPGRADE = True
             Start_Upgrade()

@@ -98,31 +98,31 @@ Partial Public Class frmSPI_Interface
         sInfo = ""
         sSpace = Space(20) & "• "
 
-        If (iMsg = 0) Then
+        If (iMsg = NO_FAULT) Then
             lblMessage.ForeColor = Color.Black
             lblMessage.Text = "Connected - " & PortSetting.Name
         Else
             lblMessage.ForeColor = Color.Red
             sInfo = ""
             Select Case iMsg
-                Case 1
+                Case COMM_LOST
                     sMsg = "Could not reconnect to SPI Device."
-                Case 2
+                Case NO_COMM
                     sMsg = "Could not establish communications with an SPI Device."
                     sInfo = "Make sure that:" & vbCrLf & sSpace & "Cable is Connected." & vbCrLf & sSpace & "Power Applied" & vbCrLf & sSpace & """Stopped"" (Speed Control)" & vbCrLf
-                Case 3
+                Case NOT_CONNECTED
                     sMsg = "Cable not Connected to PC or Drive."
                     sInfo = "Make sure that:" & vbCrLf & sSpace & "Cable is Connected." & vbCrLf & sSpace & "Power Applied to the Drive" & vbCrLf & vbCrLf & "    To verify cable, jumper pins 7 and 10 at Drive end."
-                Case 7
+                Case NOT_POWERED
                     sMsg = "Drive may not be Powered"
                     sInfo = "Make sure that:" & vbCrLf & sSpace & "Cable is Connected." & vbCrLf & sSpace & "Power Applied to the Drive" & vbCrLf & vbCrLf & "    To verify cable, jumper pins 7 and 10 at Drive end."
-                Case 8
+                Case LOOP_BACK_CONNECTED
                     sMsg = "Cable has ""Loop-Back"" Connected."
                     sInfo = vbCrLf & "   Remove Jumper between pins 7 and 10." & vbCrLf & "Then make sure that:" & vbCrLf & sSpace & "Cable is Connected to the Drive." & vbCrLf & sSpace & "Power Applied to the Drive" & vbCrLf
-                Case 5
+                Case ACCESS_DENIED
                     sMsg = "Access denied to selected COM Port."
                     sInfo = "Select Another Comm Port."
-                Case 6
+                Case UNKNOWN_DRIVE
                     sMsg = "Unknown Drive Type"
             End Select
 
