@@ -5,18 +5,18 @@ Partial Public Class frmSPI_Interface
 
     Private Function iGetSettings(ByVal bDisplay As Boolean, ByVal iCommand As Integer) As Integer
         Dim Result As DialogResult
-        Dim cs, Addr As Integer
+        Dim iByte2Send, Addr As Integer
         Dim bSpeedControl As Boolean
         Dim chDrvType As Char
         Dim iRetVal As Integer
         If iCommand = 0 Then
             Addr = &H40
-            cs = iSet_Output(Addr, 0)
+            iByte2Send = iSet_Output(Addr, 0)
         Else
             ' Command 0 and command &H40 both address &H40; any other command is offset by &H40,
             ' so command 8 sends &H48.
             If iCommand = &H40 Then Addr = iCommand Else Addr = iCommand + &H40
-            cs = iSet_Output(Addr, 0)
+            iByte2Send = iSet_Output(Addr, 0)
         End If
         ' A forced type skips the serial exchange and loads the given string into the input buffer
         ' as if the device had replied.
@@ -24,7 +24,7 @@ Partial Public Class frmSPI_Interface
             Set_Defaults(True, "")
             Set_Input_Buffer(strForceType)
         Else
-            Call SPI_Send_Recv(Addr, cs)
+            Call SPI_Send_Recv(Addr, iByte2Send)
         End If
         chDrvType = Chr(SPI_Input(1))
         Select Case chDrvType
