@@ -21,9 +21,6 @@ Partial Public Class frmSPI_Interface
         Comm.Close()
         Me.Close()
 
-        If bNT = True Then
-        End If
-
         Timer1.Stop()
         Timer2.Stop()
         bDelayDone = True
@@ -201,7 +198,7 @@ Partial Public Class frmSPI_Interface
         For j = 0 To UBound(iUnits, 1)
             For k = 0 To UBound(iUnits, 2)
 
-                ' Every unit index is set back to 1.
+                ' Every unit index is set back to counts.
                 iUnits(j, k) = COUNTS
 
             Next
