@@ -30,7 +30,7 @@ Module iniSpeedControl
 
         iStat = 0
         ' A file with no DrvType key is treated as an MDM setup.
-        iType = GetIniInt(sSect, "DrvType", Format(eDrive.MDM, ""))
+        iType = GetIniInt(sSect, "DrvType", eDrive.MDM)
         'Potential mismatch
         If bConnected Then
             'check for drive type mismatch, do not load setup data
@@ -75,7 +75,7 @@ Module iniSpeedControl
                     Case eDrive.MDO, eDrive.MDO2
                         iHalfFull = GetIniInt(sSect, "HALF/FULL", "1")
                     Case eDrive.MDM
-                        iMSEL = GetIniInt(sSect, "MSEL", Format(iMSEL, ""))
+                        iMSEL = GetIniInt(sSect, "MSEL", iMSEL)
                     Case Else
                 End Select
 
