@@ -156,7 +156,6 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub txtSFRQ_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSFRQ.TextChanged
-        Dim bFreqNotOK As Boolean = False
         Dim iSFRQ As Integer
         Dim ulChgd As ULong
 
@@ -184,7 +183,6 @@ Partial Public Class frmSPI_Interface
     End Sub
 
     Private Sub txtMSK_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMSK.TextChanged
-        Dim bFreqNotOK As Boolean = False
         Dim iMSK As Integer
         Dim ulChgd As ULong
 

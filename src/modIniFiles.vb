@@ -193,7 +193,7 @@ Module iniSpeedControl
     ''' Recreates the setup file with empty sections, then fills it key by key.
     ''' </summary>
     Friend Sub SPC_WriteSetupInfo()
-        Dim iPA, iCt, iStat, iType As Integer
+        Dim iPA, iStat As Integer
         Dim sDir, sSect As String
 
         On Error Resume Next
@@ -297,7 +297,6 @@ Module iniSPI_Interface
     ''' fails keeps its default.
     ''' </summary>
     Public Sub GetIniInfo()
-        Dim ct As Integer
 
         On Error Resume Next
 
@@ -327,7 +326,7 @@ Module iniSPI_Interface
 
     Public Sub WriteIniInfo()
         Dim iPA, iStat As Integer
-        Dim sDir, sSect As String
+        Dim sDir As String
         Dim strTmp As String = ""
 
         On Error Resume Next
